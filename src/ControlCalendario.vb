@@ -1,0 +1,39 @@
+Namespace Punto_Venta
+    Partial Public Class ControlCalendario
+        Dim filtrarFunciones As New FiltrarFunciones()
+        Public Property calendarioControl As MonthCalendar
+        Dim nameControl As String = Nothing
+        Sub New(nameControl As String)
+            Me.nameControl = nameControl
+            initializeControl()
+        End Sub
+        Protected Sub initializeControl()
+            calendarioControl = New MonthCalendar()
+            calendarioControl.Name = nameControl
+            calendarioControl.Location = New Point(5, 135)
+            calendarioControl.MinDate = getMinDate()
+            AddHandler calendarioControl.DateSelected, AddressOf changeDate
+        End Sub
+        Protected Function getMinDate() As Date
+            Dim currentDate = Date.Now
+            ' Drops the time of day so that today itself stays selectable as the minimum date.
+            Dim minDate As Date = New DateTime(currentDate.Year, currentDate.Month, currentDate.Day)
+            Return minDate
+        End Function
+        Protected Sub setData()
+            ' A missing selection converts to 0, which exiteEvento treats as no event.
+            filtrarFunciones.eventoId = FPuntoVenta.CBEvento.SelectedValue
+        End Sub
+        Public Sub setDataTable(table As DataTable)
+            filtrarFunciones.dtFuncion = table
+        End Sub
+        Public Delegate Function llenarComboDlg(funcionesFiltradas As DataView) As Boolean
+
+        ''' <summary>
+        ''' Hands the current filtered view to the supplied delegate and returns its result.
+        ''' </summary>
+        Private Function callback(llenarComboEvt As llenarComboDlg) As Boolean
+            Return llenarComboEvt(filtrarFunciones.funcionesFiltradas)
+        End Function
+    End Class
+End Namespace
