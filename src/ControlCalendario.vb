@@ -30,6 +30,24 @@ Namespace Punto_Venta
         Public Delegate Function llenarComboDlg(funcionesFiltradas As DataView) As Boolean
 
         ''' <summary>
+        ''' Al elegir un día se buscan las funciones del evento elegido en esa fecha, con el
+        ''' formato de FuncionesFecHor (yyyy-MM-dd), y se llenan el combo y la lista.
+        ''' </summary>
+        Private Sub changeDate(sender As Object, e As DateRangeEventArgs)
+            filtrarFunciones.fechaSeleccionada = e.Start.ToString("yyyy-MM-dd")
+            setData()
+            If filtrarFunciones.exiteEvento() AndAlso filtrarFunciones.dtFuncion IsNot Nothing Then
+                filtrarFunciones.buscarFunciones()
+                If filtrarFunciones.existenFunciones() Then
+                    callback(AddressOf FPuntoVenta.llenarComboFuncionesCalendario)
+                    Return
+                End If
+            End If
+            ' Sin evento o sin funciones ese día, la lista queda vacía.
+            FPuntoVenta.llenarComboFuncionesCalendario(Nothing)
+        End Sub
+
+        ''' <summary>
         ''' Hands the current filtered view to the supplied delegate and returns its result.
         ''' </summary>
         Private Function callback(llenarComboEvt As llenarComboDlg) As Boolean

@@ -36,6 +36,15 @@ Namespace Punto_Venta
             listFunciones.SelectedIndex = index
             '' En la posición cero pondremos un valor fijo para seleccionar funciones.
         End Sub
+        ''' <summary>
+        ''' Al elegir una función de la lista se selecciona en la forma principal.
+        ''' </summary>
+        Private Sub selectItem(sender As Object, e As EventArgs)
+            If listFunciones.SelectedIndex > 0 Then
+                Dim seleccionar As New selectedFunction(AddressOf FPuntoVenta.seleccionarFuncion)
+                seleccionar(listFunciones.SelectedValue)
+            End If
+        End Sub
         Public Sub Clear()
             ' Unbind first, because Items cannot be cleared while a DataSource is set.
             listFunciones.DataSource = Nothing

@@ -591,5 +591,165 @@ Partial Public Class DSetPv
         
     End Class
     
+    
+    Partial Public Class DTFuncionRow
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+            Me.tableDTFuncion = CType(Me.Table,DTFuncionDataTable)
+        End Sub
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class DTFuncionDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Friend ReadOnly EventoIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesTextoColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesFecHorColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesStaColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesTipColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesInfoColumn As Global.System.Data.DataColumn
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub New()
+            MyBase.New("DTFuncion")
+            Me.EventoIdColumn = Me.Columns.Add("EventoId", GetType(String))
+            Me.FuncionesIdColumn = Me.Columns.Add("FuncionesId", GetType(String))
+            Me.FuncionesTextoColumn = Me.Columns.Add("FuncionesTexto", GetType(String))
+            Me.FuncionesFecHorColumn = Me.Columns.Add("FuncionesFecHor", GetType(String))
+            Me.FuncionesStaColumn = Me.Columns.Add("FuncionesSta", GetType(String))
+            Me.FuncionesTipColumn = Me.Columns.Add("FuncionesTip", GetType(String))
+            Me.FuncionesInfoColumn = Me.Columns.Add("FuncionesInfo", GetType(String))
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(DTFuncionRow)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New DTFuncionRow(builder)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class DTZonasDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Friend ReadOnly EventoIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly ZonasColumn As Global.System.Data.DataColumn
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub New()
+            MyBase.New("DTZonas")
+            Me.EventoIdColumn = Me.Columns.Add("EventoId", GetType(String))
+            Me.FuncionesIdColumn = Me.Columns.Add("FuncionesId", GetType(String))
+            Me.ZonasColumn = Me.Columns.Add("Zonas", GetType(String))
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(DTZonasRow)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New DTZonasRow(builder)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class DTCarreraDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Friend ReadOnly idColumn As Global.System.Data.DataColumn
+        Friend ReadOnly nombreColumn As Global.System.Data.DataColumn
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub New()
+            MyBase.New("DTCarrera")
+            Me.idColumn = Me.Columns.Add("id", GetType(Integer))
+            Me.nombreColumn = Me.Columns.Add("nombre", GetType(String))
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(DTCarreraRow)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New DTCarreraRow(builder)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    Partial Public Class DTDescuentosDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Friend ReadOnly EventoIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FuncionesIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly ZonasIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly SubzonaIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly FilasIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly LugaresIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosIdColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosDesColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosPatColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosCanColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosValRefColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosValIdRefColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosExisColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentosUsoColumn As Global.System.Data.DataColumn
+        Friend ReadOnly CuponesCodColumn As Global.System.Data.DataColumn
+        Friend ReadOnly DescuentoCargoColumn As Global.System.Data.DataColumn
+        Friend ReadOnly IdLugarColumn As Global.System.Data.DataColumn
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub New()
+            MyBase.New("DTDescuentos")
+            Me.EventoIdColumn = Me.Columns.Add("EventoId", GetType(String))
+            Me.FuncionesIdColumn = Me.Columns.Add("FuncionesId", GetType(String))
+            Me.ZonasIdColumn = Me.Columns.Add("ZonasId", GetType(String))
+            Me.SubzonaIdColumn = Me.Columns.Add("SubzonaId", GetType(String))
+            Me.FilasIdColumn = Me.Columns.Add("FilasId", GetType(String))
+            Me.LugaresIdColumn = Me.Columns.Add("LugaresId", GetType(String))
+            Me.DescuentosIdColumn = Me.Columns.Add("DescuentosId", GetType(String))
+            Me.DescuentosDesColumn = Me.Columns.Add("DescuentosDes", GetType(String))
+            Me.DescuentosPatColumn = Me.Columns.Add("DescuentosPat", GetType(String))
+            Me.DescuentosCanColumn = Me.Columns.Add("DescuentosCan", GetType(String))
+            Me.DescuentosValRefColumn = Me.Columns.Add("DescuentosValRef", GetType(String))
+            Me.DescuentosValIdRefColumn = Me.Columns.Add("DescuentosValIdRef", GetType(String))
+            Me.DescuentosExisColumn = Me.Columns.Add("DescuentosExis", GetType(String))
+            Me.DescuentosUsoColumn = Me.Columns.Add("DescuentosUso", GetType(String))
+            Me.CuponesCodColumn = Me.Columns.Add("CuponesCod", GetType(String))
+            Me.DescuentoCargoColumn = Me.Columns.Add("DescuentoCargo", GetType(String))
+            Me.IdLugarColumn = Me.Columns.Add("IdLugar", GetType(String))
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(DTDescuentosRow)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New DTDescuentosRow(builder)
+        End Function
+    End Class
+    
 End Class
 End Namespace

@@ -63,6 +63,33 @@ Public Class FLogin_ActualizarDatos
         Next
     End Sub
 
+    Private Sub LlenarEventos(eventos As Object)
+        'Se limpian las tablas temporales de Eventos, Funciones y Zonas
+        DSet.Tables("DTEvento").Rows.Clear()
+        DSet.Tables("DTFuncion").Rows.Clear()
+        DSet.Tables("DTZonas").Rows.Clear()
+
+        For Each evento In eventos
+            DSet.Tables("DTEvento").Rows.Add(evento.Item("EventoId"), evento.Item("EventoTitulo"))
+            For Each funcion In evento.Item("Funciones")
+                DSet.Tables("DTFuncion").Rows.Add(evento.Item("EventoId"), funcion.Item("FuncionesId"), funcion.Item("FuncionesTexto"), funcion.Item("FuncionesFecHor"),
+                                                  funcion.Item("FuncionesSta"), funcion.Item("FuncionesTip"), funcion.Item("FuncionesInfo"))
+                ' Las zonas de la función se guardan como el texto JSON que lee CrearControles.
+                DSet.Tables("DTZonas").Rows.Add(evento.Item("EventoId"), funcion.Item("FuncionesId"), JsonConvert.SerializeObject(funcion.Item("Zonas")))
+            Next
+        Next
+
+        Dim CBEventos As ComboBox = LlenarComboEvento(DSet.Tables("DTEvento"))
+        FPuntoVenta.CBEvento.DisplayMember = "EventoTitulo"
+        FPuntoVenta.CBEvento.ValueMember = "EventoId"
+        FPuntoVenta.CBEvento.DataSource = CBEventos.DataSource
+
+        DTVFuncionesTable = DSet.Tables("DTFuncion")
+        If ObjCalendar IsNot Nothing Then
+            ObjCalendar.setDataTable(DTVFuncionesTable)
+        End If
+    End Sub
+
     Private Sub LlenarDescuentos(ListadoDescuentos As Object)
         'Se limpia la tabla temporal de Descuentos
         DSet.Tables("DTDescuentos").Rows.Clear()

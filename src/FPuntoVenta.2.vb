@@ -14,6 +14,11 @@ Partial Public Class FPuntoVenta
     ''' </summary>
     Dim TotalDesc As Double
 
+    ''' <summary>
+    ''' Tabla de eventos que LlenarComboEvento entrega al buscador de eventos.
+    ''' </summary>
+    Friend DataSourceEventos As DataTable
+
 
 #Region "EVENTOS DE CONTROLES"
 

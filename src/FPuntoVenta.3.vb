@@ -260,9 +260,9 @@ Partial Public Class FPuntoVenta
                         ZPreciosId = BolD.Cells("Pedido_ZPreciosId").Value,
                         BoleteriasId = BolD.Cells("Pedido_Pedido_BoleteriasId").Value,
                         CajerosId = BolD.Cells("Pedido_CajerosId").Value,
-                        PrecioBol = BolD.Cells("Pedido_PrecioBoleto").Value,
-                        CargoSer = BolD.Cells("Pedido_CargoServicio").Value,
-                        Titulo = BolD.Cells("Pedido_EventoTitulo").Value,
+                        PrecioBol = BolD.Cells("Pedido_PrecioReal").Value,
+                        CargoSer = BolD.Cells("Pedido_CargoReal").Value,
+                        Titulo = BolD.Cells("Pedido_Descripcion").Value,
                         BoletosNumero = BolD.Cells("Pedido_BoletosNumero").Value,
                         NumeroPase = BolD.Cells("Pedido_NumeroPase").Value,
                         VentasBolTip = BolD.Cells("Pedido_VentasBolTip").Value,
@@ -288,6 +288,45 @@ Partial Public Class FPuntoVenta
                         .ReservacionId = ReservacionId,
                         .Total = getCantidad(g, CargoSer, PrecioBol)}
         Return query.ToArray
+    End Function
+
+    ''' <summary>
+    ''' Los boletos del grupo: tipo, lugar y descuento de cada renglón.
+    ''' </summary>
+    Private Function getTipoBoleto(ByVal g As IEnumerable(Of DataGridViewRow)) As Boleto()
+        Return (From BolD In g Select New Boleto With {
+                    .VentasBolTip = BolD.Cells("Pedido_VentasBolTip").Value,
+                    .SubzonaId = BolD.Cells("Pedido_SubzonaId").Value,
+                    .FilasId = BolD.Cells("Pedido_FilasId").Value,
+                    .LugaresId = BolD.Cells("Pedido_LugaresId").Value,
+                    .Lugar = BolD.Cells("Pedido_Lugar").Value,
+                    .DescuentosId = BolD.Cells("Pedido_DescuentosId").Value}).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Los descuentos aplicados en el grupo, con cuántos boletos y cuánto descuenta cada uno.
+    ''' </summary>
+    Private Function getConcesion(ByVal g As IEnumerable(Of DataGridViewRow)) As Concesion()
+        Return (From BolD In g Where CInt(BolD.Cells("Pedido_DescuentosId").Value) <> 0
+                Group By DescuentosId = CInt(BolD.Cells("Pedido_DescuentosId").Value) Into d = Group
+                Select New Concesion With {
+                    .DescuentosId = DescuentosId,
+                    .Cantidad = d.Count,
+                    .Descuento = d.Sum(Function(r) CDbl(r.Cells("Pedido_Descuento").Value))}).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Importe del grupo: sus subtotales más el cargo por servicio de los tipos que lo pagan.
+    ''' </summary>
+    Private Function getCantidad(ByVal g As IEnumerable(Of DataGridViewRow), ByVal CargoSer As Object, ByVal PrecioBol As Object) As Double
+        Dim Total As Double = 0
+        For Each BolD In g
+            Total += CDbl(BolD.Cells("Pedido_SubTotal").Value)
+            If Not {"EXCLUSIVO", "CORTESIA", "RESERVADO"}.Contains(BolD.Cells("Pedido_VentasBolTip").Value.ToString) Then
+                Total += CDbl(BolD.Cells("Pedido_DescuentoCargo").Value)
+            End If
+        Next
+        Return Total
     End Function
 
     Private Function getPrePaquete() As PaqueteItem()

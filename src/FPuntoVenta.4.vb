@@ -16,7 +16,7 @@ Partial Public Class FPuntoVenta
     ''' <summary>
     ''' PintarSubZonas fills this with one entry per drawn subzone, and ClearMapa empties it.
     ''' </summary>
-    Dim puntos As List(Of ZonaMapa)
+    Dim puntos As New List(Of ZonaMapa)
     Dim imageMapa As Image
     Dim Cargando As CLCargando.FCargando
 
@@ -599,6 +599,62 @@ Partial Public Class FPuntoVenta
             End If
         Catch ex As Exception
 
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Convierte el texto "x1,y1,x2,y2,..." de una subzona en los puntos de su contorno.
+    ''' </summary>
+    Private Function getPuntos(coordenadas As Object) As Point()
+        Dim valores As Integer() = coordenadas.ToString.Split(","c).Select(Function(v) CInt(v.Trim)).ToArray
+        Return Enumerable.Range(0, valores.Length \ 2).Select(Function(i) New Point(valores(2 * i), valores(2 * i + 1))).ToArray
+    End Function
+
+    ''' <summary>
+    ''' La subzona cuyo contorno contiene el punto, o Nothing.
+    ''' </summary>
+    Private Function SubZonaEn(punto As Point) As ZonaMapa
+        For Each zp As ZonaMapa In puntos
+            Using contorno As New Drawing2D.GraphicsPath
+                contorno.AddPolygon(zp.p)
+                If contorno.IsVisible(punto) Then Return zp
+            End Using
+        Next
+        Return Nothing
+    End Function
+
+    Private Sub PanelCanvas_Paint(sender As Object, e As PaintEventArgs) Handles PanelCanvas.Paint
+        ' Lo dibujado con CreateGraphics se pierde al repintar, así que se vuelve a dibujar aquí.
+        If imageMapa IsNot Nothing Then
+            e.Graphics.DrawImage(imageMapa, New Point(0, 0))
+        End If
+        For Each zp As ZonaMapa In puntos
+            e.Graphics.DrawPolygon(New Pen(Color.Black, 0), zp.p)
+        Next
+    End Sub
+
+    Private Sub PanelCanvas_MouseMove(sender As Object, e As MouseEventArgs) Handles PanelCanvas.MouseMove
+        PanelCanvas.Cursor = If(SubZonaEn(e.Location) Is Nothing, Cursors.Default, Cursors.Hand)
+    End Sub
+
+    Private Sub PanelCanvas_Click(sender As Object, e As EventArgs) Handles PanelCanvas.Click
+        Try
+            Dim zp As ZonaMapa = SubZonaEn(CType(e, MouseEventArgs).Location)
+            If zp IsNot Nothing Then
+                ZonaIdSelect = zp.zona
+                SubZonaIdSelect = zp.subzona
+                LimpiarGridDiseño()
+                LlenarLugares(CBEvento.SelectedValue, CBFuncion.SelectedValue, ZonaIdSelect, SubZonaIdSelect)
+                PanelCanvas.Visible = False
+                DGVDiseno.Visible = True
+                BRegresar.Visible = True
+                BMas.Visible = True
+                BMenos.Visible = True
+                BBorrarSeleccion.Visible = True
+                CargarPedido()
+            End If
+        Catch ex As Exception
+            ProcesoError(Me, "Error: " & ex.Message)
         End Try
     End Sub
 

@@ -2,6 +2,7 @@ Imports System.Security
 Imports System.Drawing.Printing
 Imports System.Runtime.CompilerServices
 Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
 Imports System.Net.NetworkInformation
 Imports System.Threading
 Imports CLLog
@@ -96,6 +97,148 @@ Partial Public Class FPuntoVenta
         ' Returns 0 when no seat matches or when Opcion is neither "FILA" nor "LUGAR".
         Return Resultado
     End Function
+    ''' <summary>
+    ''' Oculta la cuadrícula de lugares y sus botones, y vuelve a mostrar el mapa.
+    ''' </summary>
+    Private Sub OcultarGridEvento()
+        DGVDiseno.Visible = False
+        BRegresar.Visible = False
+        BMas.Visible = False
+        BMenos.Visible = False
+        BBorrarSeleccion.Visible = False
+        PanelCanvas.Visible = True
+    End Sub
+
+    Private Sub LimpiarGridDiseño()
+        DGVDiseno.Rows.Clear()
+        DGVDiseno.Columns.Clear()
+        DGVLugares.Rows.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Pide al web service los lugares de una subzona y los pone en DGVLugares y en la cuadrícula
+    ''' DGVDiseno: un renglón por fila (HeaderCell.Tag = FilasId) y una celda por lugar
+    ''' (Tag = LugaresId). Libre en gris, RESERVADO en amarillo, vendido en rojo, OFF sin lugar.
+    ''' </summary>
+    Private Sub LlenarLugares(EventoId As Integer, FuncionesId As Integer, ZonasId As Integer, SubzonaId As Integer)
+        Dim Peticion As String = JsonConvert.SerializeObject(New With {.key = ApiKey, EventoId, FuncionesId, ZonasId, SubzonaId})
+        Dim Resultado As JObject = JsonConvert.DeserializeObject(Cifrar.Desencriptar_AES(WSAutenticacion.WebService.getLugares(Cifrar.Encriptar_AES(Peticion, Key)), Key))
+        If CInt(Resultado("codigo").ToString) <> 0 Then
+            Throw New Exception(Resultado("mensaje").ToString)
+        End If
+
+        If DGVLugares.Columns.Count = 0 Then
+            For Each Columna As String In {"Fila", "LugaresLug", "LugaresStatus", "FilasId", "LugaresId"}
+                DGVLugares.Columns.Add(Columna, Columna)
+            Next
+        End If
+        For Each Lugar In Resultado("respuesta")("Lugares")
+            DGVLugares.Rows.Add(Lugar("Fila").ToString, Lugar("LugaresLug").ToString, Lugar("LugaresStatus").ToString, Lugar("FilasId").ToString, Lugar("LugaresId").ToString)
+        Next
+
+        Dim FilasMapa = (From r As DataGridViewRow In DGVLugares.Rows Group By FilasId = r.Cells("FilasId").Value, Fila = r.Cells("Fila").Value Into Lugares = Group).ToList
+        Filas = FilasMapa.Count
+        Columnas = If(Filas = 0, 0, FilasMapa.Max(Function(f) f.Lugares.Count))
+        For c = 1 To Columnas
+            DGVDiseno.Columns.Add("C" & c, "")
+        Next
+        For Each FilaMapa In FilasMapa
+            Dim Renglon As DataGridViewRow = DGVDiseno.Rows(DGVDiseno.Rows.Add())
+            Renglon.HeaderCell.Value = FilaMapa.Fila
+            Renglon.HeaderCell.Tag = FilaMapa.FilasId
+            For c = 0 To FilaMapa.Lugares.Count - 1
+                Dim Lugar As DataGridViewRow = FilaMapa.Lugares(c)
+                Select Case Lugar.Cells("LugaresStatus").Value.ToString
+                    Case "OFF"
+                        Renglon.Cells(c).Style.BackColor = Color.White
+                    Case "RESERVADO"
+                        Renglon.Cells(c).Style.BackColor = Color.Yellow
+                    Case "VENDIDO"
+                        Renglon.Cells(c).Style.BackColor = Color.IndianRed
+                    Case Else
+                        Renglon.Cells(c).Style.BackColor = Color.FromArgb(236, 236, 236)
+                End Select
+                If Lugar.Cells("LugaresStatus").Value.ToString <> "OFF" Then
+                    Renglon.Cells(c).Value = Lugar.Cells("LugaresLug").Value
+                    Renglon.Cells(c).Tag = Lugar.Cells("LugaresId").Value
+                End If
+            Next
+        Next
+        TamañoAsientos()
+    End Sub
+
+    ''' <summary>
+    ''' Aplica a la cuadrícula de lugares el tamaño de celda TamTot y de letra TamTotFuente.
+    ''' </summary>
+    Private Sub TamañoAsientos()
+        DGVDiseno.DefaultCellStyle.Font = New Font("Microsoft Sans Serif", TamTotFuente)
+        For Each Columna As DataGridViewColumn In DGVDiseno.Columns
+            Columna.Width = TamTot
+        Next
+        For Each Renglon As DataGridViewRow In DGVDiseno.Rows
+            Renglon.Height = TamTot
+        Next
+    End Sub
+
+    Private Sub BMas_Click(sender As Object, e As EventArgs) Handles BMas.Click
+        TamTot += TamCelda
+        TamTotFuente += TamFuenteCelta
+        TamañoAsientos()
+    End Sub
+
+    Private Sub BMenos_Click(sender As Object, e As EventArgs) Handles BMenos.Click
+        If TamTot > TamCelda + TamFuenteCelta Then
+            TamTot -= TamCelda
+            TamTotFuente -= TamFuenteCelta
+            TamañoAsientos()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Un lugar libre o RESERVADO entra al pedido como un renglón; uno vendido o que ya está en el
+    ''' pedido no hace nada.
+    ''' </summary>
+    Private Sub DGVDiseno_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVDiseno.CellClick
+        Try
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse DGVDiseno.Rows(e.RowIndex).Cells(e.ColumnIndex).Tag Is Nothing Then Exit Sub
+            Dim Lugar As String = DGVDiseno.Rows(e.RowIndex).HeaderCell.Value.ToString & DGVDiseno.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString
+            Dim FilasId As Integer = ObtenerFilaLugar(Lugar, "FILA")
+            Dim LugaresId As Integer = ObtenerFilaLugar(Lugar, "LUGAR")
+            Dim Estatus As String = (From r As DataGridViewRow In DGVLugares.Rows Where CInt(r.Cells("LugaresId").Value) = LugaresId Select Status = r.Cells("LugaresStatus").Value.ToString).FirstOrDefault
+            Dim EnPedido As Boolean = DGVPedido.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells("Pedido_EventoId").Value = CBEvento.SelectedValue And r.Cells("Pedido_FuncionesId").Value = CBFuncion.SelectedValue And r.Cells("Pedido_FilasId").Value = FilasId And r.Cells("Pedido_LugaresId").Value = LugaresId)
+            If EnPedido Or Estatus = "VENDIDO" Or Estatus = "OFF" Then Exit Sub
+
+            Tiempo()
+            LimpiarCalculadora()
+            AgregarEvento(CBEvento.SelectedValue, CBFuncion.SelectedValue, ZonaIdSelect, SubZonaIdSelect, FilasId, LugaresId, Lugar,
+                          ObtnerCostoEvento(ZonasSelect, "Costo Boleto", ZonaIdSelect), ObtnerCostoEvento(ZonasSelect, "Cargo Servicio", ZonaIdSelect),
+                          CBEvento.SelectedText, e.RowIndex, e.ColumnIndex, "NORMAL", "Boleto Normal", Estatus)
+            CargarPedido()
+            ObtenerTotal()
+        Catch ex As Exception
+            ProcesoError(Me, "Error: " + ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Quita del pedido los lugares de la subzona mostrada y vuelve a pintar la cuadrícula.
+    ''' </summary>
+    Private Sub BBorrarSeleccion_Click(sender As Object, e As EventArgs) Handles BBorrarSeleccion.Click
+        Try
+            For i = DGVPedido.Rows.Count - 1 To 0 Step -1
+                Dim Renglon As DataGridViewRow = DGVPedido.Rows(i)
+                If Renglon.Cells("Pedido_EventoId").Value = CBEvento.SelectedValue And Renglon.Cells("Pedido_FuncionesId").Value = CBFuncion.SelectedValue And Renglon.Cells("Pedido_ZonasId").Value = ZonaIdSelect And Renglon.Cells("Pedido_SubzonaId").Value = SubZonaIdSelect Then
+                    TotalDesc -= CDbl(Renglon.Cells("Pedido_Descuento").Value)
+                    DGVPedido.Rows.RemoveAt(i)
+                End If
+            Next
+            ActualizarPedido()
+            ObtenerTotal()
+        Catch ex As Exception
+            ProcesoError(Me, "Error: " + ex.Message)
+        End Try
+    End Sub
+
     Private Sub BRegresar_Click(sender As Object, e As EventArgs) Handles BRegresar.Click
         Try
             'Evento ejecutado al hacer clic en el boton regresar para ocultar el mapa y mostrar la lista de eventos

@@ -1,6 +1,22 @@
 Namespace Punto_Venta
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FPuntoVenta
     Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
 
     'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
     'Se puede modificar usando el Diseñador de Windows Forms.  
@@ -420,6 +436,10 @@ Partial Class FPuntoVenta
         Me.DGVPedido.AllowUserToResizeRows = False
         Me.DGVPedido.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGVPedido.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Pedido_EventoId, Me.Pedido_FuncionesId, Me.Pedido_ZonasId, Me.Pedido_SubzonaId, Me.Pedido_FilasId, Me.Pedido_LugaresId, Me.Pedido_Lugar, Me.Pedido_Cantidad, Me.Pedido_Descripcion, Me.Pedido_Descuento, Me.Pedido_SubTotal, Me.Fila, Me.Columna, Me.Pedido_VentasBolTip, Me.Pedido_TipoBoleto, Me.Pedido_BanderaBoleto, Me.Pedido_DescuentosId, Me.Pedido_DescuentoCargo, Me.Pedido_PrecioReal, Me.Pedido_CargoReal})
+        For Each NombreColumna As String In {"Pedido_ZPreciosId", "Pedido_Pedido_BoleteriasId", "Pedido_CajerosId", "Pedido_BoletosNumero", "Pedido_NumeroPase", "Pedido_VBTTitulo", "ReservacionId"}
+            Me.DGVPedido.Columns.Add(NombreColumna, NombreColumna)
+            Me.DGVPedido.Columns(NombreColumna).Visible = False
+        Next
         Me.DGVPedido.Location = New System.Drawing.Point(6, 23)
         Me.DGVPedido.Margin = New System.Windows.Forms.Padding(0)
         Me.DGVPedido.MultiSelect = False

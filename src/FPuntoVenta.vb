@@ -49,18 +49,21 @@ Partial Public Class FPuntoVenta
     Friend WithEvents BImprimirWeb As Button
     Friend WithEvents Label9 As Label
     Friend WithEvents TBScanear As TextBox
-    Private WithEvents Botones As Button
+    Private WithEvents Botones As New Button
 
     ''' <summary>
     ''' The sign-in dialog is modal, so nothing below runs until it closes. Event data is then
     ''' loaded before Limpiar resets the order.
     ''' </summary>
-    Private Sub FPuntoVenta_Load(sender As Object, e As EventArgs)
+    Private Sub FPuntoVenta_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Dim fl As New FLogin_InicioSesion()
             fl.ShowDialog()
             Text = TituloForma(Name)
+            registroClientes()
             FLogin_ActualizarDatos.ShowDialog()
+            ' Las opciones guardadas se aplican al iniciar.
+            If verCalendario() Then visualizarCalendario(True)
             ' The handler is called directly with 0 as sender, so it must not rely on sender being
             ' the control.
             CBEvento_SelectionChangeCommitted(0, e)
