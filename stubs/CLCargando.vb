@@ -1,4 +1,6 @@
-' Stand-in for the CLCargando library: the "loading" window that shows Texto.
+' Stand-in for the CLCargando library: the "loading" window that shows Texto. The program opens
+' it with ShowDialog from a BackgroundWorker thread; under Mono a modal window on a second thread
+' takes over the modal loop of the window that opened it, so this stand-in shows no modal window.
 Namespace CLCargando
 
     Public Class FCargando
@@ -23,6 +25,10 @@ Namespace CLCargando
                 LTexto.Text = value
             End Set
         End Property
+
+        Public Shadows Function ShowDialog() As DialogResult
+            Return DialogResult.None
+        End Function
 
     End Class
 
