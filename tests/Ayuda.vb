@@ -13,7 +13,15 @@ Public Module Ayuda
     Public Taquilla As Global.Servidor.ServicioTaquilla
     Public Const Puerto As Integer = 5391
 
+    Private ReadOnly Relojes As New List(Of Timer)
+
     Public Sub Preparar()
+        Relojes.ForEach(Sub(r) r.Stop())
+        Relojes.Clear()
+        For Each abierta In Application.OpenForms.Cast(Of Form)().ToList()
+            abierta.Close()
+            abierta.Dispose()
+        Next
         If Taquilla Is Nothing Then
             Taquilla = New Global.Servidor.ServicioTaquilla(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "datos.json"))
             Taquilla.Iniciar("http://localhost:" & Puerto & "/")
@@ -51,21 +59,22 @@ Public Module Ayuda
     ''' <summary>
     ''' Cuando se abra una ventana del tipo T, se le aplica la acción (una vez por ventana).
     ''' </summary>
-    Public Sub AlAbrir(Of T As Form)(accion As Action(Of T), Optional veces As Integer = 1)
+    Public Sub AlAbrir(Of T As Form)(accion As Action(Of T), Optional veces As Integer = 1, Optional titulo As String = Nothing)
         Dim atendidas As New List(Of Form)
         Dim reloj As New Timer With {.Interval = 150}
         AddHandler reloj.Tick, Sub()
-                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso Not atendidas.Contains(x))
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso Not atendidas.Contains(x) AndAlso (titulo Is Nothing OrElse x.Text = titulo) AndAlso (GetType(T) IsNot GetType(Form) OrElse x.GetType().Name = "MessageBoxForm"))
                                    If f Is Nothing Then Return
                                    atendidas.Add(f)
                                    If atendidas.Count >= veces Then reloj.Stop()
                                    accion(f)
                                End Sub
+        Relojes.Add(reloj)
         reloj.Start()
     End Sub
 
-    Public Sub Cerrar(Of T As Form)(Optional veces As Integer = 1)
-        AlAbrir(Of T)(Sub(f) f.Close(), veces)
+    Public Sub Cerrar(Of T As Form)(Optional veces As Integer = 1, Optional titulo As String = Nothing)
+        AlAbrir(Of T)(Sub(f) f.Close(), veces, titulo)
     End Sub
 
     ''' <summary>Abre la forma principal: inicia sesión y actualiza la información.</summary>

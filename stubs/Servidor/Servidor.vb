@@ -95,6 +95,8 @@ Namespace Servidor
                     Errores.Add(peticion)
                     Return Respuesta(0, "ERROR REGISTRADO")
                 End If
+                ' El registro de clientes no lleva llave: el punto de venta no la envía.
+                If metodo = "registrarCliente" Then Return RegistrarCliente(peticion)
                 If peticion("key") Is Nothing OrElse Not Sesiones.ContainsKey(peticion("key").ToString()) Then Return Respuesta(8, "LLAVE NO VALIDA, INICIE SESION DE NUEVO")
                 Select Case metodo
                     Case "getInformacionVenta" : Return InformacionVenta()
@@ -102,7 +104,6 @@ Namespace Servidor
                     Case "insertarVenta" : Return InsertarVenta(peticion)
                     Case "liberaLugaresPV" : Return LiberarLugares(peticion)
                     Case "impresionWeb" : Return ImpresionWeb(peticion)
-                    Case "registrarCliente" : Return RegistrarCliente(peticion)
                     Case "accesoEvento" : Return AccesoEvento(peticion)
                     Case "getMapaCoordenadas" : Return MapaCoordenadas(peticion)
                     Case "getLugares" : Return Lugares(peticion)
