@@ -47,6 +47,8 @@ Public Class PruebasTaquilla
         f.TBReferencia.Text = "ZZZZZZZZZZ"
         f.BImprimirWeb.PerformClick()
         Assert.Contains("NO EXISTE UNA VENTA CON LA REFERENCIA ZZZZZZZZZZ", CLGeneral.CLGeneral.Mensajes)
+        Assert.Equal("impresionWeb (WS)", Taquilla.Errores.Last()("metodo").ToString())
+        Assert.Contains("NO EXISTE UNA VENTA CON LA REFERENCIA ZZZZZZZZZZ", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "Log", "Log_" & Date.Now.ToString("yyyyMMdd") & ".txt")))
         Dim abierta As Boolean = False
         AlAbrir(Of CLPuntoVenta.FPuntoVenta_Impresion)(Sub(i)
                                                              abierta = (i.LReferencia.Text = "ABC")
