@@ -66,4 +66,25 @@ Public Class PruebasMapa
         Assert.True(f.PanelCanvas.Visible)
         Salir(f)
     End Sub
+
+    <Fact>
+    Public Sub PedidoMixto_SiNoSeConfirmaSeLiberanLosLugaresPorCobrar()
+        Dim f = Entrar()
+        Elegir(f, 1, 11)
+        f.TCSeleccion.SelectedIndex = 1
+        Llamar(f, "TCSeleccion_Selected", f.TCSeleccion, New TabControlEventArgs(f.TPMapa, 1, TabControlAction.Selected))
+        AbrirSubzona(f, 300, 200)
+        ClicLugar(f, 2, 0)
+        ClicLugar(f, 2, 1)
+        AlAbrir(Of CLPuntoVenta.FPuntoVenta_TipoBoleto)(Sub(d) CType(d.Controls.Find("BRESERVADO", True)(0), Button).PerformClick())
+        Llamar(f, "DGVPedido_CellClick", f.DGVPedido, New DataGridViewCellEventArgs(f.DGVPedido.Columns("Pedido_TipoBoleto").Index, 0))
+        CLGeneral.CLGeneral.RespuestaAutomatica = False
+        f.BFinalizar.PerformClick()
+        Assert.Contains("EL PEDIDO INCLUYE BOLETOS RESERVADOS QUE QUEDARAN APARTADOS SIN COBRO, ¿Desea proceder con la venta?", CLGeneral.CLGeneral.Mensajes)
+        Dim reserva = Taquilla.Reservaciones.Last()
+        Assert.Equal({"RESERVADO", "LIBERADO"}, reserva("Items").Select(Function(i) i("Estado").ToString()).ToArray())
+        Assert.Equal(Color.Yellow, f.DGVDiseno.Rows(2).Cells(0).Style.BackColor)
+        Assert.Equal(Color.FromArgb(236, 236, 236), f.DGVDiseno.Rows(2).Cells(1).Style.BackColor)
+        Salir(f)
+    End Sub
 End Class
