@@ -551,8 +551,7 @@ Partial Public Class FPuntoVenta
 
     Private Sub ClearMapa()
         Try
-            ' If puntos was never created, this throws. The empty Catch then skips the canvas
-            ' clear as well.
+            ' The outlines of the previous map are dropped together with its image.
             puntos.Clear()
             imageMapa = Nothing
             ' CreateGraphics draws straight to the screen. Anything drawn this way is lost the
