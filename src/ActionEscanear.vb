@@ -33,7 +33,7 @@ Namespace Punto_Venta
         ''' </summary>
         Public Function accesarAEvento() As String
             Dim resultado As String = WSAutenticacion.WebService.accesoEvento(Cifrar.Encriptar_AES(objectToString(), Key))
-            response = JsonConvert.DeserializeObject(Cifrar.Desencriptar_AES(resultado, Key))
+            response = strRespuestatoJson(resultado)
             If response Is Nothing Then Throw New Exception("Sin respuesta del servidor")
             codigo = CInt(response("codigo").ToString)
             If codigo <> 0 Then Throw New Exception(response("mensaje").ToString)

@@ -30,7 +30,7 @@ Namespace Punto_Venta
         Public Function obtenerBoletos(referencia As String, exclusivo As Integer) As Boolean
             Dim objImp As New ImpresionWeb With {.referencia = referencia, .correo = "", .key = ApiKey}
             Dim resultado As String = WSAutenticacion.WebService.impresionWeb(Cifrar.Encriptar_AES(JsonConvert.SerializeObject(objImp), Key))
-            Dim objResultado As JObject = JsonConvert.DeserializeObject(Cifrar.Desencriptar_AES(resultado, Key))
+            Dim objResultado As JObject = strRespuestatoJson(resultado)
             If objResultado IsNot Nothing AndAlso objResultado("codigo").ToString = "0" Then
                 Boletos = TryCast(objResultado("respuesta")("venta"), JArray)
             End If

@@ -27,7 +27,7 @@ Public Class FLogin_InicioSesion
     Private Sub BAceptar_Click(sender As Object, e As EventArgs) Handles BAceptar.Click
         Try
             Dim Peticion As String = JsonConvert.SerializeObject(New With {.usuario = TBUsuario.Text, .password = TBPassword.Text})
-            Dim Resultado As JObject = JsonConvert.DeserializeObject(Cifrar.Desencriptar_AES(WSAutenticacion.WebService.iniciarSesion(Cifrar.Encriptar_AES(Peticion, Key)), Key))
+            Dim Resultado As JObject = strRespuestatoJson(WSAutenticacion.WebService.iniciarSesion(Cifrar.Encriptar_AES(Peticion, Key)))
             If Resultado Is Nothing Then
                 Throw New Exception("No se pudo conectar con el servidor, intente de nuevo.")
             End If

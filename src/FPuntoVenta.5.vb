@@ -122,7 +122,7 @@ Partial Public Class FPuntoVenta
     ''' </summary>
     Private Sub LlenarLugares(EventoId As Integer, FuncionesId As Integer, ZonasId As Integer, SubzonaId As Integer)
         Dim Peticion As String = JsonConvert.SerializeObject(New With {.key = ApiKey, EventoId, FuncionesId, ZonasId, SubzonaId})
-        Dim Resultado As JObject = JsonConvert.DeserializeObject(Cifrar.Desencriptar_AES(WSAutenticacion.WebService.getLugares(Cifrar.Encriptar_AES(Peticion, Key)), Key))
+        Dim Resultado As JObject = strRespuestatoJson(WSAutenticacion.WebService.getLugares(Cifrar.Encriptar_AES(Peticion, Key)))
         If CInt(Resultado("codigo").ToString) <> 0 Then
             Throw New Exception(Resultado("mensaje").ToString)
         End If

@@ -220,9 +220,15 @@ Namespace Servidor
             Return Respuesta(0, "", New JObject From {{"referencia", referencia}, {"mensaje", If(mixto, "EL PEDIDO INCLUYE BOLETOS RESERVADOS QUE QUEDARAN APARTADOS SIN COBRO", "")}})
         End Function
 
+        ''' <summary>Los boletos de una reservación que esperan su pago.</summary>
+        Private Shared Function ItemsPendientes(reserva As JObject) As List(Of JObject)
+            If reserva Is Nothing Then Return New List(Of JObject)
+            Return reserva("Items").Cast(Of JObject)().Where(Function(i) i("Estado").ToString() = "PENDIENTE").ToList()
+        End Function
+
         Private Function InsertarVenta(peticion As JObject) As JObject
             Dim reserva As JObject = Reservacion(peticion, "referencia")
-            Dim pendientes = If(reserva Is Nothing, New List(Of JObject), reserva("Items").Cast(Of JObject)().Where(Function(i) i("Estado").ToString() = "PENDIENTE").ToList())
+            Dim pendientes = ItemsPendientes(reserva)
             If pendientes.Count = 0 Then Return Respuesta(3, "LA REFERENCIA " & CStr(peticion("referencia")) & " NO TIENE LUGARES POR VENDER")
             Dim usuario As String = Sesiones(peticion("key").ToString())("usuario").ToString()
             For Each item In pendientes
@@ -239,7 +245,7 @@ Namespace Servidor
 
         Private Function LiberarLugares(peticion As JObject) As JObject
             Dim reserva As JObject = Reservacion(peticion, "referencia")
-            Dim pendientes = If(reserva Is Nothing, New List(Of JObject), reserva("Items").Cast(Of JObject)().Where(Function(i) i("Estado").ToString() = "PENDIENTE").ToList())
+            Dim pendientes = ItemsPendientes(reserva)
             If pendientes.Count = 0 Then Return Respuesta(3, "LA REFERENCIA " & CStr(peticion("referencia")) & " NO TIENE LUGARES POR LIBERAR")
             pendientes.ForEach(Sub(i) i("Estado") = "LIBERADO")
             Return Respuesta(0, "LUGARES LIBERADOS", New JObject From {{"referencia", reserva("referencia")}})
