@@ -166,13 +166,15 @@ Public Class FLogin_ActualizarDatos
 
     ''' <summary>
     ''' The checks run from five dots down to none so that each tick advances only one step; in the
-    ''' opposite order a single tick would cascade from no dots straight to five. At 300 ms per
+    ''' opposite order a single tick would cascade from no dots straight to five. The step from five
+    ''' dots back to none leaves at once, so the empty state is shown for a tick too. At 300 ms per
     ''' tick, the six states cycle every 1.8 s.
     ''' </summary>
     Private Sub TLActualizar_Tick(sender As Object, e As EventArgs) Handles TLActualizar.Tick
         Try
             If LActualizandoInfo.Text = "Actualizando Información....." Then
                 LActualizandoInfo.Text = "Actualizando Información"
+                Exit Sub
             End If
             If LActualizandoInfo.Text = "Actualizando Información...." Then
                 LActualizandoInfo.Text = "Actualizando Información....."

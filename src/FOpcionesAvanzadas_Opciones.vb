@@ -51,6 +51,7 @@ Public Class FOpcionesAvanzadas_Opciones
             If FOpcionesAvanzadas_ConfigurarWS.BAceptar.Tag = 1 Then
                 Dim fi As New FLogin_InicioSesion
                 fi.ShowDialog()
+                fi.Dispose()
                 FLogin_ActualizarDatos.ShowDialog()
             End If
         Catch ex As Exception

@@ -118,8 +118,7 @@ Partial Public Class FPuntoVenta
                     If DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_FuncionesId").Value > 0 Then
 
                         ' Subtotal is quantity times the ticket unit price, e.g. 3 × 150.00 =
-                        ' 450.00. The price depends only on ZonasSelect and the line's zone,
-                        ' because ObtenerPrecioEvento does not use the event or function id.
+                        ' 450.00. The price is that of the line's own event, function and zone.
                         DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_SubTotal").Value = (CDbl(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_Cantidad").Value) * ObtenerPrecioEvento(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_EventoId").Value, DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_FuncionesId").Value, DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_ZonasId").Value, "Costo Boleto"))
 
                         ' Raising a quantity recomputes only the service charge and leaves the
@@ -235,15 +234,17 @@ Partial Public Class FPuntoVenta
     End Function
 
     ''' <summary>
-    ''' Both known options pass Opcion on unchanged. Any other Opcion returns 0.0.
+    ''' Both known options pass Opcion on unchanged, with the zones of the line's own event and
+    ''' function. Any other Opcion returns 0.0.
     ''' </summary>
     Public Function ObtenerPrecioEvento(EventoId As Integer, FuncionesId As Integer, ZonasId As Integer, Opcion As String) As Double
         ObtenerPrecioEvento = 0.0
+        Dim Zonas As String = DSet.Tables("DTZonas").Select("EventoId='" & EventoId & "' AND FuncionesId='" & FuncionesId & "'")(0)("Zonas").ToString
         Select Case Opcion
             Case "Costo Boleto"
-                ObtenerPrecioEvento = ObtnerCostoEvento(ZonasSelect, Opcion, ZonasId)
+                ObtenerPrecioEvento = ObtnerCostoEvento(Zonas, Opcion, ZonasId)
             Case "Cargo Servicio"
-                ObtenerPrecioEvento = ObtnerCostoEvento(ZonasSelect, Opcion, ZonasId)
+                ObtenerPrecioEvento = ObtnerCostoEvento(Zonas, Opcion, ZonasId)
             Case Else
 
         End Select
@@ -259,7 +260,9 @@ Partial Public Class FPuntoVenta
             ' This counts grid lines, not tickets: a line with quantity 3 adds 1.
             cantidad_boletos.Text = DGVPedido.Rows.Count 'Obtener el total de boletos del pedido
 
-            Total = pedidos.Sum(Function(pedido) pedido.Cells("Pedido_SubTotal").Value)
+            ' A discounted line's Pedido_SubTotal already has its discount taken off, so the
+            ' discount is added back here and subtracted once, from TBDescuento, below.
+            Total = pedidos.Sum(Function(pedido) CDbl(pedido.Cells("Pedido_SubTotal").Value) + CDbl(pedido.Cells("Pedido_Descuento").Value))
 
             TBSubTotal.Text = (Total).ToString("C")
             ' The discount box is always overwritten from TotalDesc, so a typed value does not

@@ -129,9 +129,9 @@ Partial Public Class FPuntoVenta
     Private Sub BImprimirWeb_Click(sender As Object, e As EventArgs) Handles BImprimirWeb.Click
         Try
             If TBReferencia.Text.Length > 0 Then
-                ' Only 10-character references are accepted from this button, although
-                ' ImprimirWebReferencia also takes 16. Empty text does nothing.
-                If TBReferencia.Text.Length = 10 Then
+                ' 10- and 16-character references are accepted, as ImprimirWebReferencia takes
+                ' both. Empty text does nothing.
+                If TBReferencia.Text.Length = 10 Or TBReferencia.Text.Length = 16 Then
                     ImprimirWebReferencia(TBReferencia.Text)
                     ' ImprimirWebReferencia catches its own errors, so the box is cleared whatever
                     ' the outcome.
@@ -162,8 +162,8 @@ Partial Public Class FPuntoVenta
                 objFImpresion.LReferencia.Text = TBReferencia.Text
                 objFImpresion.LApiKey.Text = ApiKey
                 objFImpresion.LBRutaApp.Text = Application.StartupPath
-                objFImpresion.ShowDialog()
                 objFImpresion.LUsuario.Text = Usuario
+                objFImpresion.ShowDialog()
             End If
         Catch ex As Exception
             ProcesoError(Me, "Error: " & ex.Message)
@@ -206,10 +206,13 @@ Partial Public Class FPuntoVenta
             If Sesion <= Date.Now Then
                 ' The timer is stopped before the modal login opens. Timer ticks still arrive
                 ' while a dialog is shown, so this keeps a second login window from stacking up.
-                ' Nothing here restarts it.
+                ' Closing the login without logging in ends the program, so once it returns the
+                ' session is good and the timer runs again.
                 TSesion.Enabled = False
                 Dim objFLogin As New FLogin_InicioSesion
                 objFLogin.ShowDialog()
+                objFLogin.Dispose()
+                TSesion.Enabled = True
             End If
         Catch ex As Exception
             ProcesoError(Me, "Error: " & ex.Message)
@@ -454,13 +457,13 @@ Partial Public Class FPuntoVenta
 
     Private Sub TSMActualizarInfo_Click(sender As Object, e As EventArgs) Handles TSMActualizarInfo.Click
         Try
-            ' Both lists are unbound before the prompt, so they stay empty even when the user
-            ' declines.
-            CBEvento.DataSource = Nothing
-            CBFuncion.DataSource = Nothing
+            ' Both lists are unbound only when the refresh runs, so declining leaves them as
+            ' they were.
             If DGVPedido.Rows.Count > 0 Then
                 If CLGeneral.MensajePregunta("Al realizar una actualización de Eventos y Paquetes, cualquier venta no concluida se cancelará ¿Desea continuar con la Actualización?", Me.Text) Then
                     ' A pending order is dropped only after the user confirms.
+                    CBEvento.DataSource = Nothing
+                    CBFuncion.DataSource = Nothing
                     Limpiar()
                     FLogin_ActualizarDatos.ShowDialog()
                 End If
@@ -470,6 +473,8 @@ Partial Public Class FPuntoVenta
                 If ObjListFn IsNot Nothing Then
                     ObjListFn.Clear()
                 End If
+                CBEvento.DataSource = Nothing
+                CBFuncion.DataSource = Nothing
 
                 FLogin_ActualizarDatos.ShowDialog()
             End If

@@ -12,6 +12,11 @@ Namespace Punto_Venta
 #Region "Click"
 
 #Region "DGV Pedido"
+        ' Under Mono a click on a column header raises ColumnHeaderMouseClick but no CellClick.
+        Private Sub DGVPedido_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGVPedido.ColumnHeaderMouseClick
+            DGVPedido_CellClick(sender, New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
+        End Sub
+
         'Evento para mostrar la pastilla de tipo de Boletos'
         Private Sub DGVPedido_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVPedido.CellClick
             Try

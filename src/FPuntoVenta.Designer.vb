@@ -557,7 +557,7 @@ Partial Class FPuntoVenta
         Me.Pedido_TipoBoleto.Name = "Pedido_TipoBoleto"
         Me.Pedido_TipoBoleto.ReadOnly = True
         Me.Pedido_TipoBoleto.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.Pedido_TipoBoleto.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Automatic
+        Me.Pedido_TipoBoleto.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.Pedido_TipoBoleto.Width = 32
         '
         'Pedido_BanderaBoleto

@@ -59,6 +59,7 @@ Partial Public Class FPuntoVenta
         Try
             Dim fl As New FLogin_InicioSesion()
             fl.ShowDialog()
+            fl.Dispose()
             Text = TituloForma(Name)
             registroClientes()
             FLogin_ActualizarDatos.ShowDialog()

@@ -22,13 +22,37 @@ Public Class PruebasInicio
     Private Declare Ansi Function XInternAtom Lib "libX11.so.6" (d As IntPtr, nombre As String, soloSiExiste As Boolean) As IntPtr
     Private Declare Function XSendEvent Lib "libX11.so.6" (d As IntPtr, w As IntPtr, propagar As Boolean, mascara As IntPtr, ByRef e As XClientMessageEvent) As Integer
     Private Declare Function XFlush Lib "libX11.so.6" (d As IntPtr) As Integer
+    Private Declare Function XGetWindowAttributes Lib "libX11.so.6" (d As IntPtr, w As IntPtr, ByRef atributos As XWindowAttributes) As Integer
+
+    <StructLayout(LayoutKind.Sequential)>
+    Private Structure XWindowAttributes
+        Public x, y, width, height, border_width, depth As Integer
+        Public visual, root As IntPtr
+        Public clase, bit_gravity, win_gravity, backing_store As Integer
+        Public backing_planes, backing_pixel As IntPtr
+        Public save_under As Integer
+        Public colormap As IntPtr
+        Public map_installed, map_state As Integer
+        Public all_event_masks, your_event_mask, do_not_propagate_mask As IntPtr
+        Public override_redirect As Integer
+        Public screen As IntPtr
+    End Structure
+
+    ''' <summary>
+    ''' La ventana ya se ve en pantalla (IsViewable), como la espera quien la cierra. Las ventanas
+    ''' de inicio de sesión que otras pruebas cerraron en este proceso llevan el mismo título.
+    ''' </summary>
+    Private Function Visible(d As IntPtr, w As IntPtr) As Boolean
+        Dim atributos As New XWindowAttributes
+        Return XGetWindowAttributes(d, w, atributos) <> 0 AndAlso atributos.map_state = 2
+    End Function
 
     Private Function Ventana(d As IntPtr, titulo As String) As IntPtr
         Dim raiz, padre, hijos As IntPtr, n As Integer
         XQueryTree(d, XDefaultRootWindow(d), raiz, padre, hijos, n)
         For i = 0 To n - 1
             Dim w As IntPtr = Marshal.ReadIntPtr(hijos, i * IntPtr.Size), nombre As IntPtr
-            If XFetchName(d, w, nombre) <> 0 AndAlso Marshal.PtrToStringAnsi(nombre).Contains(titulo) Then Return w
+            If XFetchName(d, w, nombre) <> 0 AndAlso Marshal.PtrToStringAnsi(nombre).Contains(titulo) AndAlso Visible(d, w) Then Return w
         Next
         Return IntPtr.Zero
     End Function

@@ -80,9 +80,12 @@ Public Class PruebasOpciones
                                                                     vistas.Add(v.Controls.Find("LEventos", True)(0).Text)
                                                                     v.Close()
                                                                 End Sub)
-        f.TSMCorteCaja.PerformClick()
-        f.TSMRepimpresion.PerformClick()
-        f.IMPBOLDUROSToolStripMenuItem.PerformClick()
+        ' Las cinco opciones de la barra ocupan cada una los 134 pixeles de ancho del diseñador.
+        Dim opciones = Enumerable.Range(0, 5).Select(Function(k) f.MSPrincipal.GetItemAt(f.MSPrincipal.Items(0).Bounds.X + 134 * k + 67, 20)).ToArray()
+        Assert.Equal(f.MSPrincipal.Items.Cast(Of ToolStripItem)().ToArray(), opciones)
+        opciones(0).PerformClick()
+        opciones(1).PerformClick()
+        opciones(4).PerformClick()
         Assert.Equal({ApiKey, ApiKey & " cajero " & Application.StartupPath, "Eventos: 3"}, vistas.ToArray())
         Salir(f)
     End Sub
@@ -95,6 +98,8 @@ Public Class PruebasOpciones
         CLGeneral.CLGeneral.RespuestaAutomatica = False
         f.TSMActualizarInfo.PerformClick()
         Assert.Equal(1, f.DGVPedido.Rows.Count)
+        Assert.Equal(3, CType(f.CBEvento.DataSource, DataTable).Rows.Count)
+        Assert.NotNull(f.CBFuncion.DataSource)
         CLGeneral.CLGeneral.RespuestaAutomatica = True
         f.TSMActualizarInfo.PerformClick()
         Assert.Equal(0, f.DGVPedido.Rows.Count)

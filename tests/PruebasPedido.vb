@@ -6,7 +6,7 @@ Public Class PruebasPedido
     End Function
 
     <Fact>
-    Public Sub QuitarRenglon_YCancelarPedidoSoloAlConfirmar()
+    Public Sub QuitarRenglon_VolverANormalConSuFuncion_YCancelarPedidoSoloAlConfirmar()
         Dim f = Entrar()
         Elegir(f, 1, 11)
         f.B2.PerformClick()
@@ -15,6 +15,13 @@ Public Class PruebasPedido
         f.DGVPedido.CurrentCell = f.DGVPedido.Rows(0).Cells("Pedido_Lugar")
         f.BQuitar.PerformClick()
         Assert.Equal(1, f.DGVPedido.Rows.Count)
+        Assert.Equal("$132.00", f.TBTotal.Text)
+        Elegir(f, 1, 12)
+        AlAbrir(Of CLPuntoVenta.FPuntoVenta_TipoBoleto)(Sub(d) CType(d.Controls.Find("BCORTESIA", True)(0), Button).PerformClick())
+        Llamar(f, "DGVPedido_CellClick", f.DGVPedido, New DataGridViewCellEventArgs(ColumnaTipo(f), 0))
+        Assert.Equal("$0.00", f.TBTotal.Text)
+        AlAbrir(Of CLPuntoVenta.FPuntoVenta_TipoBoleto)(Sub(d) CType(d.Controls.Find("BNORMAL", True)(0), Button).PerformClick())
+        Llamar(f, "DGVPedido_CellClick", f.DGVPedido, New DataGridViewCellEventArgs(ColumnaTipo(f), 0))
         Assert.Equal("$132.00", f.TBTotal.Text)
         CLGeneral.CLGeneral.RespuestaAutomatica = False
         Llamar(f, "BCancelarPedido_Click", f, EventArgs.Empty)
@@ -38,10 +45,10 @@ Public Class PruebasPedido
         Llamar(f, "DGVPedido_CellClick", f.DGVPedido, New DataGridViewCellEventArgs(ColumnaTipo(f), 0))
         Assert.Equal("70", f.DGVPedido.Rows(0).Cells("Pedido_Descuento").Value.ToString())
         Assert.Equal("280", f.DGVPedido.Rows(0).Cells("Pedido_SubTotal").Value.ToString())
-        Assert.Equal("$280.00", f.TBSubTotal.Text)
+        Assert.Equal("$350.00", f.TBSubTotal.Text)
         Assert.Equal("$70.00", f.TBDescuento.Text)
         Assert.Equal("$35.00", f.TBCargoPorServicio.Text)
-        Assert.Equal("$245.00", f.TBTotal.Text)
+        Assert.Equal("$315.00", f.TBTotal.Text)
 
         AlAbrir(Of CLPuntoVenta.FPuntoVenta_TipoBoleto)(Sub(d) CType(d.Controls.Find("BCORTESIA", True)(0), Button).PerformClick())
         Llamar(f, "DGVPedido_CellClick", f.DGVPedido, New DataGridViewCellEventArgs(ColumnaTipo(f), 0))
@@ -56,7 +63,12 @@ Public Class PruebasPedido
         f.B3.PerformClick()
         BotonZona(f, 103).PerformClick()
         AlAbrir(Of CLPuntoVenta.FPuntoVenta_TipoBoleto)(Sub(d) CType(d.Controls.Find("BCORTESIA", True)(0), Button).PerformClick())
-        Llamar(f, "DGVPedido_CellClick", f.DGVPedido, New DataGridViewCellEventArgs(ColumnaTipo(f), -1))
+        ' Un clic en el encabezado "Tipo", como lo recibe la tabla del ratón.
+        Dim encabezado = f.DGVPedido.GetCellDisplayRectangle(ColumnaTipo(f), -1, False)
+        Dim clic As New MouseEventArgs(MouseButtons.Left, 1, encabezado.X + 5, encabezado.Y + 5, 0)
+        Llamar(f.DGVPedido, "OnMouseDown", clic)
+        Llamar(f.DGVPedido, "OnMouseUp", clic)
+        Llamar(f.DGVPedido, "OnMouseClick", clic)
         Assert.True(f.DGVPedido.Rows.Cast(Of DataGridViewRow).All(Function(r) r.Cells("Pedido_VentasBolTip").Value = "CORTESIA"))
         Assert.Equal("$0.00", f.TBTotal.Text)
         Dim antes = Impresos().Length
@@ -118,7 +130,9 @@ Public Class PruebasPedido
         Dim f = Entrar()
         Dim llave = ApiKey
         Sesion = Date.Now.AddMinutes(-1)
+        Dim inicio As FLogin_InicioSesion = Nothing
         AlAbrir(Of FLogin_InicioSesion)(Sub(l)
+                                              inicio = l
                                               l.TBUsuario.Text = "ventas"
                                               l.TBPassword.Text = "ventas123"
                                               l.BAceptar.PerformClick()
@@ -126,7 +140,8 @@ Public Class PruebasPedido
         Llamar(f, "TSesion_Tick", f, EventArgs.Empty)
         Assert.NotEqual(llave, ApiKey)
         Assert.Equal("ventas", Usuario)
-        Assert.False(f.TSesion.Enabled)
+        Assert.True(f.TSesion.Enabled)
+        Assert.True(inicio.IsDisposed)
         Salir(f)
     End Sub
 End Class

@@ -10,6 +10,17 @@ Public Class PruebasReglas
     End Sub
 
     <Fact>
+    Public Sub EtiquetaActualizando_UnPasoPorTickConSuEstadoVacio()
+        Dim a As New FLogin_ActualizarDatos
+        a.LActualizandoInfo.Text = "Actualizando Información....."
+        Llamar(a, "TLActualizar_Tick", a, EventArgs.Empty)
+        Assert.Equal("Actualizando Información", a.LActualizandoInfo.Text)
+        Llamar(a, "TLActualizar_Tick", a, EventArgs.Empty)
+        Assert.Equal("Actualizando Información.", a.LActualizandoInfo.Text)
+        a.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub TituloForma_UsaElTituloQueSeEntrega()
         Preparar()
         Assert.Equal("PUNTO DE VENTA - CAMBIAR URL WEBSERVICE", TituloForma("FOpcionesAvanzadas_ConfigurarWS"))

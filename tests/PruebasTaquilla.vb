@@ -44,14 +44,14 @@ Public Class PruebasTaquilla
         f.BImprimirWeb.PerformClick()
         Assert.Equal(antes + 1, Impresos().Length)
         Assert.Equal("", f.TBReferencia.Text)
-        f.TBReferencia.Text = "ZZZZZZZZZZ"
+        f.TBReferencia.Text = "ZZZZZZZZZZZZZZZZ"
         f.BImprimirWeb.PerformClick()
-        Assert.Contains("NO EXISTE UNA VENTA CON LA REFERENCIA ZZZZZZZZZZ", CLGeneral.CLGeneral.Mensajes)
+        Assert.Contains("NO EXISTE UNA VENTA CON LA REFERENCIA ZZZZZZZZZZZZZZZZ", CLGeneral.CLGeneral.Mensajes)
         Assert.Equal("impresionWeb (WS)", Taquilla.Errores.Last()("metodo").ToString())
-        Assert.Contains("NO EXISTE UNA VENTA CON LA REFERENCIA ZZZZZZZZZZ", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "Log", "Log_" & Date.Now.ToString("yyyyMMdd") & ".txt")))
+        Assert.Contains("NO EXISTE UNA VENTA CON LA REFERENCIA ZZZZZZZZZZZZZZZZ", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "Log", "Log_" & Date.Now.ToString("yyyyMMdd") & ".txt")))
         Dim abierta As Boolean = False
         AlAbrir(Of CLPuntoVenta.FPuntoVenta_Impresion)(Sub(i)
-                                                             abierta = (i.LReferencia.Text = "ABC")
+                                                             abierta = (i.LReferencia.Text = "ABC" AndAlso i.LUsuario.Text = "cajero")
                                                              i.Close()
                                                          End Sub)
         f.TBReferencia.Text = "ABC"
