@@ -21,6 +21,9 @@ Namespace Punto_Venta
             listFunciones.DisplayMember = "FuncionesTexto"
             ' Both column names must exist in the bound view, or binding fails.
             listFunciones.ValueMember = "FuncionesId"
+            ' The list is refilled on each new date or event, so the handler is taken off first
+            ' and one selection runs selectItem once.
+            RemoveHandler listFunciones.SelectedValueChanged, AddressOf selectItem
             AddHandler listFunciones.SelectedValueChanged, AddressOf selectItem
             ' Binding selects the first row by itself, so the selection is cleared to start with
             ' nothing chosen.

@@ -136,6 +136,7 @@ Public Class FLogin_ActualizarDatos
             ModPrincipal.envioError(EnvioError)
 
             Call ModPrincipal.ProcesoError(Me, "Error al cargar la información, es posible que se haya tenido un problema de conexión hacia el servidor.")
+            Me.Close()
         Catch ex As Exception
             With EnvioError
                 Dim clase As String = ""

@@ -111,7 +111,8 @@ Partial Public Class FPuntoVenta
             Dim FilasCount = DGVPedido.Rows.GetRowCount(DataGridViewElementStates.Selected)
             Dim FilasId As Integer = 0
             If FilasCount > 0 Then
-                For UnicaFila As Integer = 0 To FilasCount - 1
+                ' Backwards, so removing a line that reaches zero leaves the lines still to go.
+                For UnicaFila As Integer = FilasCount - 1 To 0 Step -1
                     FilasId = DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_FilasId").Value
                     ' A positive Pedido_FuncionesId marks an event ticket line. Any other line is
                     ' priced as a package.
@@ -126,11 +127,11 @@ Partial Public Class FPuntoVenta
                         If Opcion = "Agregar" Then
                             TBCargoPorServicio.Text = CalcularCargo.ToString("C")
                         Else
-                            If (DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "CORTESIA" Or DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "EXCLUSIVO") Then
+                            If (DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "CORTESIA" And DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "EXCLUSIVO") Then
                                 TBCargoPorServicio.Text = CalcularCargo.ToString("C")
                                 ' The running discount drops by this line's discount, e.g. 50.00 −
                                 ' 20.00 = 30.00. ObtenerTotal later writes it to TBDescuento.
-                                TotalDesc = (CDbl(TBDescuento.Text) - CDbl(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_Descuento").Value)).ToString("C")
+                                TotalDesc -= CDbl(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_Descuento").Value)
                             End If
 
                             ' When a line reaches zero, its seat flag is read and released before
@@ -153,8 +154,8 @@ Partial Public Class FPuntoVenta
 
                         If Opcion = "Agregar" Then
                         Else
-                            If (DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "CORTESIA" Or DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "EXCLUSIVO") Then
-                                TotalDesc = (CDbl(TBDescuento.Text) - CDbl(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_Descuento").Value)).ToString("C")
+                            If (DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "CORTESIA" And DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_VentasBolTip").Value <> "EXCLUSIVO") Then
+                                TotalDesc -= CDbl(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_Descuento").Value)
                             End If
                             If CInt(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_Cantidad").Value.ToString()) = 0 Then
                                 LimpiarAsiento(DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_BanderaBoleto").Value)
@@ -299,8 +300,8 @@ Partial Public Class FPuntoVenta
                     CalcularPrecio("Quitar")
                 Next
                 For f As Integer = 0 To FilasCount - 1
-                    LimpiarAsiento(DGVPedido.Rows(index).Cells("Pedido_BanderaBoleto").Value)
-                    DGVPedido.Rows.RemoveAt(DGVPedido.SelectedRows(f).Index) 'Esto elimna el pedido del DGV
+                    LimpiarAsiento(DGVPedido.SelectedRows(0).Cells("Pedido_BanderaBoleto").Value)
+                    DGVPedido.Rows.RemoveAt(DGVPedido.SelectedRows(0).Index) 'Esto elimna el pedido del DGV
                 Next
             End If
             ObtenerTotal()

@@ -70,6 +70,7 @@ Partial Public Class FPuntoVenta
                                         If CLGeneral.MensajePregunta(Respuesta("respuesta").Item("mensaje").ToString + ", ¿Desea proceder con la venta?", Me.Text) = True Then
                                             DetenerCargando()
                                             FormOP.ShowDialog()
+                                            FormOP.Dispose()
                                         Else
                                             FormOP.LiberarLugares()
                                             DetenerCargando()
@@ -77,6 +78,7 @@ Partial Public Class FPuntoVenta
                                     Else
                                         DetenerCargando()
                                         FormOP.ShowDialog()
+                                        FormOP.Dispose()
                                     End If
 
 
@@ -126,7 +128,7 @@ Partial Public Class FPuntoVenta
 
                                             Else
                                                 DetenerCargando()
-                                                Throw New Exception("Es posible que no se concrete la impresión de boletos, por favor vaya al módulo de reimpresión para imprimir los boletos de las ultimas transacciones")
+                                                ProcesoError(Me, "Es posible que no se concrete la impresión de boletos, por favor vaya al módulo de reimpresión para imprimir los boletos de las ultimas transacciones")
                                             End If
 
                                         Else
@@ -153,9 +155,9 @@ Partial Public Class FPuntoVenta
                         Exit Do
                     End If
 
-                    ' This check runs again only after a failed result.
+                    ' This check runs again only after a failed result, and at most three times in all.
                     error_ += 1
-                    exito = PeticionWS(Me)
+                    If error_ < 3 Then exito = PeticionWS(Me)
                 Loop While error_ <= 2
 
                 DetenerCargando()
@@ -184,9 +186,8 @@ Partial Public Class FPuntoVenta
             End If
             If Not IsNothing(respuesta2) Then
 
-                ' json2 is never assigned in this method, so the request field is overwritten with
-                ' the decryption of an empty string.
-                ErrorTB.request = Cifrar.Desencriptar_AES(json2, Key)
+                ' After the sale request, json holds it.
+                ErrorTB.request = Cifrar.Desencriptar_AES(json, Key)
                 Log.GuardarLog(Application.StartupPath, DateTime.Now, Usuario, "ERROR", Me.Name, "ERROR SISTEMA", "Envío Venta: " + Cifrar.Desencriptar_AES(json, Key))
                 Log.GuardarLog(Application.StartupPath, DateTime.Now, Usuario, "ERROR", Me.Name, "ERROR SISTEMA", "Respuesta Venta: " + Cifrar.Desencriptar_AES(respuestaTB, Key))
             End If
@@ -243,9 +244,8 @@ Partial Public Class FPuntoVenta
         Pedido = getPrePedido()
         Paquetes = getPrePaquete()
         Pedidos = getPedidoJson(Pedido, Paquetes)
-        ' This removes the text null wherever it appears in the serialized order, before it is
-        ' encrypted.
-        Pedidos = Pedidos.Replace("null", "")
+        ' The null values of the serialized order are removed before it is encrypted.
+        Pedidos = QuitarNulos(Pedidos)
         String_ = Cifrar.Encriptar_AES(Pedidos, Key)
         Return String_
     End Function

@@ -537,7 +537,8 @@ Partial Public Class FPuntoVenta
                 DetenerCargando()
             End If
         Catch ex As Exception
-
+            DetenerCargando()
+            ProcesoError(Me, "Error: " & ex.Message)
         End Try
     End Sub
 
@@ -584,6 +585,8 @@ Partial Public Class FPuntoVenta
             Dim MyPen As New Pen(Color.Black, 0)
             Dim grafico As Graphics = PanelCanvas.CreateGraphics
             grafico.DrawPolygon(MyPen, codigo)
+            grafico.Dispose()
+            MyPen.Dispose()
 
         Catch ex As Exception
 

@@ -179,6 +179,7 @@ Namespace Punto_Venta
                         End If
                     End If
                 End If
+                TipoBoleto.Dispose()
             Catch ex As Exception
                 ' Errors are reported through ProcesoError and do not leave the click handler.
                 ' Rows already changed before the error keep their new values.
@@ -384,11 +385,12 @@ Namespace Punto_Venta
 #Region "BackGround"
         Private Sub BWEspera_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWCargando.DoWork
             Try
-                Control.CheckForIllegalCrossThreadCalls = False
                 ' The loading dialog is kept in Cargando so the form holds a reference to it while
-                ' it is open.
+                ' it is open. It runs on this thread; DetenerCargando closes it through Invoke, or,
+                ' when it comes before the dialog is shown, through this Shown handler.
                 Cargando = New FCargando
                 Cargando.Texto = TextoCargando
+                AddHandler Cargando.Shown, Sub() If BWCargando.CancellationPending Then Cargando.Close()
                 ' ShowDialog blocks the worker thread, so the background work does not finish
                 ' until the loading dialog closes.
                 Cargando.ShowDialog()

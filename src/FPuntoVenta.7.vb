@@ -37,7 +37,8 @@ Partial Public Class FPuntoVenta
     Private Sub DetenerCargando()
         Try
             ' Errors are swallowed, so this may be called when no loading form is open.
-            Cargando.Close()
+            BWCargando.CancelAsync()
+            Cargando.Invoke(New MethodInvoker(AddressOf Cargando.Close))
         Catch ex As Exception
 
         End Try
@@ -61,13 +62,13 @@ Partial Public Class FPuntoVenta
                     Case "EFECTIVO"
                         ' With Cantidad 1, SubTotal 100 and DescuentosCan 10, this returns 10 and
                         ' SubTotalDesc becomes 90.
-                        TotalDescCalculado = Unitario - (Unitario - D("DescuentosCan")) * Cantidad
+                        TotalDescCalculado = SubTotal - (Unitario - D("DescuentosCan")) * Cantidad
                         SubTotalDesc = (Unitario - D("DescuentosCan")) * Cantidad
 
                     Case "PORCENTAJE"
                         ' DescuentosCan is a percent here: 15 on a unit price of 200 with Cantidad
                         ' 1 returns 30 and leaves 170.
-                        TotalDescCalculado = Unitario - (Unitario - ((Unitario * (D("DescuentosCan") / 100)))) * Cantidad
+                        TotalDescCalculado = SubTotal - (Unitario - ((Unitario * (D("DescuentosCan") / 100)))) * Cantidad
                         SubTotalDesc = (Unitario - ((Unitario * (D("DescuentosCan") / 100)))) * Cantidad
 
                 End Select
@@ -101,9 +102,8 @@ Partial Public Class FPuntoVenta
                             TotalDescCalculado = (TotalCargo - ((TotalCargo * (D("DescuentosCan") / 100)))) * Cantidad
                     End Select
                 Else
-                    ' Without a charge discount, the full Cargo comes back once and is not
-                    ' multiplied by Cantidad.
-                    TotalDescCalculado = Cargo
+                    ' Without a charge discount, the full Cargo comes back for every ticket.
+                    TotalDescCalculado = Cargo * Cantidad
                 End If
             Next
 

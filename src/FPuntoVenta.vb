@@ -170,9 +170,10 @@ Partial Public Class FPuntoVenta
 
     Private Sub DGVPaquete_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGVPaquete.CellClick
         Try
-            ' This uses the grid's current row, not the clicked cell's row. The cell strings are
+            ' This uses the clicked cell's row; a header click adds nothing. The cell strings are
             ' converted to the parameter types using the current culture.
-            Dim Indice As Integer = DGVPaquete.CurrentRow.Index
+            Dim Indice As Integer = e.RowIndex
+            If Indice < 0 Then Exit Sub
             AgregarPaquete(DGVPaquete.Rows(Indice).Cells("Paquete_PaqueteId").Value.ToString, DGVPaquete.Rows(Indice).Cells("Paquete_Precio").Value.ToString, DGVPaquete.Rows(Indice).Cells("Paquete_PaqueteNom").Value.ToString, DGVPaquete.Rows(Indice).Cells("Paquete_CarSer").Value.ToString)
             TBDescripcion.Text = DGVPaquete.Rows(Indice).Cells("Paquete_Descripcion").Value.ToString
             ' The total is refreshed after the row and charge are updated, so it includes them.

@@ -88,7 +88,7 @@ Public Class FPuntoVenta_OpcionesPago
                                 Exit While
                             End If
                             Reintentos += 1
-                            OpResult = PeticionWS(Me)
+                            If Reintentos < 3 Then OpResult = PeticionWS(Me)
                             If Reintentos > 2 Then
                                 Exit While
                             End If
@@ -214,7 +214,7 @@ Public Class FPuntoVenta_OpcionesPago
                             Exit While
                         End If
                         Reintentos += 1
-                        OpResult = PeticionWS(Me)
+                        If Reintentos < 3 Then OpResult = PeticionWS(Me)
                         If Reintentos > 2 Then
                             Exit While
                         End If
@@ -410,9 +410,9 @@ Public Class FPuntoVenta_OpcionesPago
         Try
             IniciarCargando("Cancelando Venta")
             Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "INFO", Me.Name, "INICIO", "COMIENZA LA LIBERACION DE LUGARES AL CANCELAR LA VENTA CON TIPO DE PAGO TARJETA")
-            ActualizarVenta = Respuesta("respuesta").Item("referencia").ToString
             OpResult = PeticionWS(Me)
             If Not IsNothing(Respuesta) Then
+                ActualizarVenta = Respuesta("respuesta").Item("referencia").ToString
                 While True
                     If OpResult Then
                         Lib_resVenta = LiberarBoletos(ActualizarVenta)
@@ -427,7 +427,7 @@ Public Class FPuntoVenta_OpcionesPago
                         Exit While
                     End If
                     Reintentos += 1
-                    OpResult = PeticionWS(Me)
+                    If Reintentos < 3 Then OpResult = PeticionWS(Me)
                     If Reintentos > 2 Then
                         Exit While
                     End If
@@ -517,15 +517,14 @@ Public Class FPuntoVenta_OpcionesPago
     End Sub
     ''' <summary>
     ''' Shows the loading dialog modally on the worker thread. ShowDialog blocks that thread until
-    ''' DetenerCargando closes the form from the UI thread.
+    ''' DetenerCargando closes the form through Invoke, or, when it comes before the dialog is
+    ''' shown, through the Shown handler.
     ''' </summary>
     Private Sub BWEspera_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWCargando.DoWork
         Try
-            ' This flag is process-wide. Turning it off lets the loading form be touched from
-            ' another thread without the cross-thread check.
-            Control.CheckForIllegalCrossThreadCalls = False
             Cargando = New CLCargando.FCargando
             Cargando.Texto = TextoCargando
+            AddHandler Cargando.Shown, Sub() If BWCargando.CancellationPending Then Cargando.Close()
             Cargando.ShowDialog()
         Catch ex As Exception
         End Try
@@ -550,12 +549,13 @@ Public Class FPuntoVenta_OpcionesPago
         End Try
     End Sub
     ''' <summary>
-    ''' Cargando starts as an unshown instance, so calling this before the worker has shown a dialog
-    ''' closes a form that was never displayed.
+    ''' Called before the worker has shown its dialog, this leaves the cancellation that the dialog's
+    ''' Shown handler reads.
     ''' </summary>
     Private Sub DetenerCargando()
         Try
-            Cargando.Close()
+            BWCargando.CancelAsync()
+            Cargando.Invoke(New MethodInvoker(AddressOf Cargando.Close))
         Catch ex As Exception
         End Try
     End Sub
@@ -569,108 +569,115 @@ Public Class FPuntoVenta_OpcionesPago
         Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "INFO", Me.Name, "INICIO", "INICIA PROCESO DE COMPRA CON TERMINAL BANREGIO")
         Dim Respuesta As JObject = FPuntoVenta.Respuesta
         Dim DatosError As New CLJSon.EnvioErrores
-        IniciarCargando("Iniciando Venta")
-        Dim reintento As Integer = 0
-        If Not IsNothing(Respuesta) Then
-            If Respuesta.Item("codigo").ToString = 0 Then
-                Dim Referencia As String = Respuesta("respuesta").Item("referencia").ToString
-                Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "INFO", Me.Name, "INICIO", "SE OBTIENE LA REFERENCIA PARA SER ACTUALIZADA, REFERENCIA: " & Referencia)
+        Try
+            IniciarCargando("Iniciando Venta")
+            Dim reintento As Integer = 0
+            If Not IsNothing(Respuesta) Then
+                If Respuesta.Item("codigo").ToString = 0 Then
+                    Dim Referencia As String = Respuesta("respuesta").Item("referencia").ToString
+                    Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "INFO", Me.Name, "INICIO", "SE OBTIENE LA REFERENCIA PARA SER ACTUALIZADA, REFERENCIA: " & Referencia)
 
-                Dim Venta As New CLTerminal.Venta
-                With Venta
-                    .User = Usuario
-                    .ApiKey = ApiKey
-                    .OldRereference = Referencia
-                End With
+                    Dim Venta As New CLTerminal.Venta
+                    With Venta
+                        .User = Usuario
+                        .ApiKey = ApiKey
+                        .OldRereference = Referencia
+                    End With
 
-                Dim conexionWS As Boolean = PeticionWS(Me)
-                While (True)
+                    Dim conexionWS As Boolean = PeticionWS(Me)
+                    While (True)
 
-                    ' The charge is attempted only once a connection check succeeds. After
-                    ' reintento passes 2, the loop stops and the cashier is told the connection
-                    ' was lost.
-                    If conexionWS Then
-                        If Venta.crearVenta() Then
-                            If Venta.insertarVentaWS(ExisteExclusivo(FPuntoVenta.DGVPedido)) Then
-                                ReferenciaVenta = Venta.getReferenciaGenerada
-                                Dim venta_response As JObject = Venta.Response.Item("respuesta")
-                                SeConcretoVenta = True
-                                ' Tickets are printed only when the service response includes
-                                ' "venta". Otherwise the cashier is sent to reprinting.
-                                If Not (venta_response.Property("venta") Is Nothing) Then
-                                    DetenerCargando()
-                                    CLImprimir.ImprimeBoletos(venta_response.Item("venta"))
-                                    FPuntoVenta_ImprimirMSG.ShowDialog()
+                        ' The charge is attempted only once a connection check succeeds. After
+                        ' reintento passes 2, the loop stops and the cashier is told the connection
+                        ' was lost.
+                        If conexionWS Then
+                            If Venta.crearVenta() Then
+                                If Venta.insertarVentaWS(ExisteExclusivo(FPuntoVenta.DGVPedido)) Then
+                                    ReferenciaVenta = Venta.getReferenciaGenerada
+                                    Dim venta_response As JObject = Venta.Response.Item("respuesta")
+                                    SeConcretoVenta = True
+                                    ' Tickets are printed only when the service response includes
+                                    ' "venta". Otherwise the cashier is sent to reprinting.
+                                    If Not (venta_response.Property("venta") Is Nothing) Then
+                                        DetenerCargando()
+                                        CLImprimir.ImprimeBoletos(venta_response.Item("venta"))
+                                        FPuntoVenta_ImprimirMSG.ShowDialog()
+                                    Else
+                                        DetenerCargando()
+                                        ProcesoError(Me, "Es posible que no se concrete la impresión de boletos,por favor vaya al módulo de reimpresión para imprimir los boletos de las ultimas transacciones ")
+                                    End If
+
                                 Else
                                     DetenerCargando()
-                                    ProcesoError(Me, "Es posible que no se concrete la impresión de boletos,por favor vaya al módulo de reimpresión para imprimir los boletos de las ultimas transacciones ")
+                                    ' Reached after the terminal charged the card. The message says
+                                    ' so, so the cashier does not charge again.
+                                    ProcesoError(Me, "Se realizo el cobro pero ocurrio un error en el servidor: " & Venta.MessageError)
                                 End If
-
+                                ' The form closes only after a successful charge. A failed charge
+                                ' leaves it open so another method can be tried, unless the decline
+                                ' handling below cancels it.
+                                Me.Close()
                             Else
                                 DetenerCargando()
-                                ' Reached after the terminal charged the card. The message says
-                                ' so, so the cashier does not charge again.
-                                ProcesoError(Me, "Se realizo el cobro pero ocurrio un error en el servidor: " & Venta.MessageError)
+                                ProcesoError(Me, Venta.MessageError)
+                                ' A decline prints the declined voucher and then cancels the sale,
+                                ' releasing the seats.
+                                ventaEsDeclinada(Venta.Venta, Venta.voucherDeclinado)
                             End If
-                            ' The form closes only after a successful charge. A failed charge
-                            ' leaves it open so another method can be tried, unless the decline
-                            ' handling below cancels it.
-                            Me.Close()
-                        Else
-                            DetenerCargando()
-                            ProcesoError(Me, Venta.MessageError)
-                            ' A decline prints the declined voucher and then cancels the sale,
-                            ' releasing the seats.
-                            ventaEsDeclinada(Venta.Venta, Venta.voucherDeclinado)
-                        End If
 
-                        Exit While
-                    Else
-                        reintento += 1
-                        conexionWS = PeticionWS(Me)
-                        If (reintento > 2) Then
                             Exit While
+                        Else
+                            reintento += 1
+                            If reintento < 3 Then conexionWS = PeticionWS(Me)
+                            If (reintento > 2) Then
+                                Exit While
+                            End If
                         End If
+                    End While
+                    If (reintento > 2) Then
+                        ProcesoError(Me, "Se perdio la conexión con el servidor, intente nuevamente")
+                        DetenerCargando()
                     End If
-                End While
-                If (reintento > 2) Then
-                    ProcesoError(Me, "Se perdio la conexión con el servidor, intente nuevamente")
+
+                Else
+                    Dim mensaje = Respuesta.Item("mensaje").ToString
+                    ProcesoError(Me, mensaje)
+                    With DatosError
+                        .clase = "FPuntoVenta_OpcionesPago"
+                        .codigoError = 0
+                        .descripcion = mensaje
+                        .key = ApiKey
+                        .metodo = "BAceptarVoucher_Click"
+                        .tipoExcepcion = TipoErrorEnvio.SP
+                        .request = ""
+                        .response = Respuesta.ToString
+                    End With
+                    Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "ERROR", Me.Name, "INICIO", "ERROR DE SISTEMA: " & Respuesta.ToString)
+                    envioError(DatosError)
                     DetenerCargando()
                 End If
-
             Else
-                Dim mensaje = Respuesta.Item("mensaje").ToString
-                ProcesoError(Me, mensaje)
+                ProcesoError(Me, "Pago con Terminal no está disponible")
                 With DatosError
                     .clase = "FPuntoVenta_OpcionesPago"
                     .codigoError = 0
-                    .descripcion = mensaje
+                    .descripcion = "No hubo respuesta por parte de W.S. (Pago Con Terminal)"
                     .key = ApiKey
                     .metodo = "BAceptarVoucher_Click"
-                    .tipoExcepcion = TipoErrorEnvio.SP
+                    .tipoExcepcion = TipoErrorEnvio.Controlado
                     .request = ""
-                    .response = Respuesta.ToString
+                    .response = ""
                 End With
-                Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "ERROR", Me.Name, "INICIO", "ERROR DE SISTEMA: " & Respuesta.ToString)
+                Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "ERROR", Me.Name, "INICIO", "Error al recuperar la referencia en el proceso de pago con terminal")
                 envioError(DatosError)
                 DetenerCargando()
             End If
-        Else
-            ProcesoError(Me, "Pago con Terminal no está disponible")
-            With DatosError
-                .clase = "FPuntoVenta_OpcionesPago"
-                .codigoError = 0
-                .descripcion = "No hubo respuesta por parte de W.S. (Pago Con Terminal)"
-                .key = ApiKey
-                .metodo = "BAceptarVoucher_Click"
-                .tipoExcepcion = TipoErrorEnvio.Controlado
-                .request = ""
-                .response = ""
-            End With
-            Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "ERROR", Me.Name, "INICIO", "Error al recuperar la referencia en el proceso de pago con terminal")
-            envioError(DatosError)
+        Catch ex As Exception
+            ' Reached when printing or the service reply fails, also after the card was charged.
             DetenerCargando()
-        End If
+            ProcesoError(Me, ex.Message)
+            Me.Close()
+        End Try
     End Sub
 
     Private Sub ventaEsDeclinada(venta As CLTerminal.PinPadVenta, ByRef voucher As JArray)

@@ -378,11 +378,11 @@ Module ModPrincipal
         'Instanciando DataSet
         DSet = New DataSet
 
-        ' A result of 0 means the path has no "\bin", and the schema is then read by a relative
-        ' name resolved against the current working directory.
+        ' A result of 0 means the path has no "\bin", and the schema is then read from the
+        ' program's own folder, whatever the working directory.
         If ValidarPublicado(Application.StartupPath) = 0 Then
 
-            DSet.ReadXmlSchema("DSetPv.xsd")
+            DSet.ReadXmlSchema(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DSetPv.xsd"))
 
         Else
 
@@ -513,15 +513,26 @@ Module ModPrincipal
         Log.GuardarLog(Application.StartupPath, Date.Now, Usuario, "INFO", "ModPrincipal", "INICIO", _
                                 "Class: getVenta, Solicitud Venta: " & strJSON)
 
-        ' This runs after logging, so the log shows the JSON before every literal "null" text is
-        ' removed.
-        strJSON = strJSON.Replace("null", "")
+        ' This runs after logging, so the log shows the JSON before its null values are removed.
+        strJSON = QuitarNulos(strJSON)
 
         ' Key must already be loaded by CargarKey. The same Key decrypts responses in
         ' strRespuestatoJson and envioError.
         Dim strCifrar As String = Cifrar.Encriptar_AES(strJSON, Key)
 
         Return strCifrar
+    End Function
+
+    ''' <summary>
+    ''' Quita los valores null de una petición JSON: la propiedad con null se omite y el null de una
+    ''' lista se elimina. Los textos quedan como están.
+    ''' </summary>
+    Friend Function QuitarNulos(ByVal strJSON As String) As String
+        Dim Peticion As JObject = JObject.Parse(strJSON)
+        For Each Nulo As JToken In Peticion.Descendants().Where(Function(t) t.Type = JTokenType.Null).ToList()
+            If TypeOf Nulo.Parent Is JProperty Then Nulo.Parent.Remove() Else Nulo.Remove()
+        Next
+        Return Peticion.ToString(Formatting.None)
     End Function
 
     ''' <summary>

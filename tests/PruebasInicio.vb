@@ -1,6 +1,9 @@
 Imports System.Runtime.InteropServices
 
-''' <summary>El programa completo: cerrar el inicio de sesión sin entrar lo termina.</summary>
+''' <summary>
+''' El programa completo, abierto desde otra carpeta como lo hace un acceso directo: cerrar el
+''' inicio de sesión sin entrar lo termina.
+''' </summary>
 Public Class PruebasInicio
 
     <StructLayout(LayoutKind.Sequential)>
@@ -60,7 +63,8 @@ Public Class PruebasInicio
     <Fact>
     Public Sub CerrarInicioDeSesion_TerminaElPrograma()
         Preparar()
-        Dim inicio As New ProcessStartInfo("mono", "Punto_Venta.exe") With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False}
+        Dim programaExe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Punto_Venta.exe")
+        Dim inicio As New ProcessStartInfo("mono", """" & programaExe & """") With {.WorkingDirectory = IO.Path.GetTempPath(), .UseShellExecute = False}
         Using programa = Process.Start(inicio)
           Try
             Dim d = XOpenDisplay(IntPtr.Zero)

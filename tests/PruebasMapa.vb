@@ -64,6 +64,12 @@ Public Class PruebasMapa
         f.BRegresar.PerformClick()
         Assert.False(f.DGVDiseno.Visible)
         Assert.True(f.PanelCanvas.Visible)
+
+        ' Sin servidor, el mapa avisa el error en lugar de quedar en blanco.
+        CLGeneral.CLGeneral.Mensajes.Clear()
+        WSAutenticacion.WebService.Url = "http://localhost:1/"
+        Llamar(f, "TCSeleccion_Selected", f.TCSeleccion, New TabControlEventArgs(f.TPMapa, 1, TabControlAction.Selected))
+        Assert.StartsWith("Error: ", CLGeneral.CLGeneral.Mensajes.Single())
         Salir(f)
     End Sub
 

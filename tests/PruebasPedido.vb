@@ -53,6 +53,9 @@ Public Class PruebasPedido
         AlAbrir(Of CLPuntoVenta.FPuntoVenta_TipoBoleto)(Sub(d) CType(d.Controls.Find("BCORTESIA", True)(0), Button).PerformClick())
         Llamar(f, "DGVPedido_CellClick", f.DGVPedido, New DataGridViewCellEventArgs(ColumnaTipo(f), 0))
         Assert.Equal("NORMAL", f.DGVPedido.Rows(0).Cells("Pedido_VentasBolTip").Value)
+        ' Un renglón de dos boletos: el 20% de los dos y, sin descuento al cargo, el cargo de los dos.
+        Assert.Equal(140.0, f.ObtenerDescuentoPrecio(1, 11, 1, 700, 2, 0))
+        Assert.Equal(70.0, f.ObtenerDescuentoCargo(1, 11, 1, 35, 2, 0))
         Salir(f)
     End Sub
 
