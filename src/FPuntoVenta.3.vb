@@ -24,10 +24,8 @@ Partial Public Class FPuntoVenta
         Dim respuestaTB As String
         Dim FormOP As New FPuntoVenta_OpcionesPago
         Dim error_prev As Boolean
-        Dim json2 As String
         Dim objBoleto As JObject
         json = String.Empty
-        json2 = String.Empty
         error_prev = False
         metodoError = String.Empty
         ErrorTB = New EnvioErrores
