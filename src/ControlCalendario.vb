@@ -17,8 +17,7 @@ Namespace Punto_Venta
         Protected Function getMinDate() As Date
             Dim currentDate = Date.Now
             ' Drops the time of day so that today itself stays selectable as the minimum date.
-            Dim minDate As Date = New DateTime(currentDate.Year, currentDate.Month, currentDate.Day)
-            Return minDate
+            Return New DateTime(currentDate.Year, currentDate.Month, currentDate.Day)
         End Function
         Protected Sub setData()
             ' A missing selection converts to 0, which exiteEvento treats as no event.

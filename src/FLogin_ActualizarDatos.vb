@@ -120,7 +120,6 @@ Public Class FLogin_ActualizarDatos
             Me.Close()
         Catch ex As JsonException
             With EnvioError
-                Dim clase As String = ""
                 .clase = "FPuntoVenta"
                 .codigoError = 0
                 .descripcion = ex.Message
@@ -139,7 +138,6 @@ Public Class FLogin_ActualizarDatos
             Me.Close()
         Catch ex As Exception
             With EnvioError
-                Dim clase As String = ""
                 .clase = "FPuntoVenta"
                 .codigoError = 0
                 .descripcion = ex.Message

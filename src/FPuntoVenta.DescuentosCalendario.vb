@@ -86,7 +86,6 @@ Partial Public Class FPuntoVenta
                                            ByVal Cargo As Double, ByVal Cantidad As Integer, ByRef SubTotalDesc As Double) As Double
         Dim TotalDescCalculado As Double = 0
         If Cargo > 0 Then
-            Dim TotalCargo As Double = Cargo
             Dim Descuentos() As DataRow =
                 DSet.Tables("DTDescuentos").Select("EventoId=" & EventoId & " AND (FuncionesId=0 OR FuncionesId=" & FuncionesId & ") AND DescuentosId=" & DescuentosId)
             'Para descuentos
@@ -94,12 +93,12 @@ Partial Public Class FPuntoVenta
                 If D("DescuentoCargo") = "si" Then
                     Select Case D("DescuentosPat")
                         Case "EFECTIVO"
-                            TotalDescCalculado = (TotalCargo - D("DescuentosCan")) * Cantidad
+                            TotalDescCalculado = (Cargo - D("DescuentosCan")) * Cantidad
 
                         Case "PORCENTAJE"
                             ' Cargo 20, Cantidad 2 and 25 percent give (20 - 5) * 2 = 30, the
                             ' charge left rather than the amount taken off.
-                            TotalDescCalculado = (TotalCargo - ((TotalCargo * (D("DescuentosCan") / 100)))) * Cantidad
+                            TotalDescCalculado = (Cargo - ((Cargo * (D("DescuentosCan") / 100)))) * Cantidad
                     End Select
                 Else
                     ' Without a charge discount, the full Cargo comes back for every ticket.
@@ -116,9 +115,8 @@ Partial Public Class FPuntoVenta
 
     Public Function CalcularCargo() As Double
         Dim TotalCargos As Double = 0
-        Dim InicioIndex As Integer = 0
         If (DGVPedido.Rows.Count > 0) Then
-            For I As Integer = InicioIndex To (DGVPedido.Rows.Count - 1)
+            For I As Integer = 0 To (DGVPedido.Rows.Count - 1)
                 ' Exclusive, courtesy and reserved seats add no service charge. Every row needs a
                 ' Pedido_VentasBolTip value, or ToString throws.
                 If (DGVPedido.Rows(I).Cells("Pedido_VentasBolTip").Value.ToString <> "EXCLUSIVO" And DGVPedido.Rows(I).Cells("Pedido_VentasBolTip").Value.ToString <> "CORTESIA" And DGVPedido.Rows(I).Cells("Pedido_VentasBolTip").Value.ToString <> "RESERVADO") Then
@@ -132,8 +130,7 @@ Partial Public Class FPuntoVenta
     Public Function RedondearDecimales(ByVal valor As Double, ByVal decimales As Integer) As String
         ' Math.Round rounds halves to even, so 0.125 becomes 0.12. The text is parsed back with
         ' CDbl in the current culture.
-        Dim resultado As String = Math.Round(valor, decimales).ToString()
-        Return resultado
+        Return Math.Round(valor, decimales).ToString()
     End Function
 
     ''' <summary>
@@ -211,9 +208,8 @@ Partial Public Class FPuntoVenta
                 Return ObjListFn.getCount() > 0
             End If
         End If
-        ' 0 converts to False: either no functions were given or there is no calendar list to
-        ' fill.
-        Return 0
+        ' Either no functions were given or there is no calendar list to fill.
+        Return False
     End Function
 
     Public Sub seleccionarFuncion(id As Object)
@@ -235,11 +231,11 @@ Partial Public Class FPuntoVenta
                 Dim errores As New EnvioErrores()
                 With errores
                     .clase = "FPuntoVenta"
-                    .codigoError = CStr(ticket.codigo)
+                    .codigoError = ticket.codigo
                     .descripcion = ex.Message
                     .key = ApiKey
                     .metodo = "escanearBoleto()"
-                    .tipoExcepcion = CStr(1)
+                    .tipoExcepcion = 1
                     .request = ticket.objectToString()
                     .response = ParseResponse.serializedObject(ticket.response)
                 End With

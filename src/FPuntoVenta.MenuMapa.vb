@@ -71,11 +71,11 @@ Partial Public Class FPuntoVenta
             ' Service replies with a nonzero code use type 1 instead.
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "AgregarEvento"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -112,11 +112,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "Limpiar"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -144,11 +144,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "BImprimirWeb_Click"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -169,11 +169,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "ImprimirWeb"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -188,11 +188,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "FPuntoVenta_MouseMove"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -218,11 +218,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSesion_Tick"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -236,11 +236,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSesion_Tick"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -282,7 +282,7 @@ Partial Public Class FPuntoVenta
                     objErrores.descripcion = objResultado("mensaje")
                     objErrores.key = ApiKey
                     objErrores.metodo = "impresionWeb (WS)"
-                    objErrores.tipoExcepcion = CStr(1)
+                    objErrores.tipoExcepcion = 1
                     objErrores.request = JsonConvert.SerializeObject(objImp)
                     objErrores.response = objResultado.ToString
                     envioError(objErrores)
@@ -302,11 +302,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "ImprimirWebReferencia"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -336,11 +336,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TBRecibo_KeyPress"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -352,8 +352,7 @@ Partial Public Class FPuntoVenta
             If TBRecibo.Text.Length > 0 And TBTotal.Text.Length > 0 Then
                 ' For example, 500 received against a total of 350 gives 150. When too little is
                 ' received, the result is negative.
-                Dim resta As Double = CDbl(TBRecibo.Text) - CDbl(TBTotal.Text)
-                Return resta
+                Return CDbl(TBRecibo.Text) - CDbl(TBTotal.Text)
 
             Else
                 ' Nothing as a Double is 0, so a change of 0 is shown while either box is empty.
@@ -403,11 +402,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMCorteCaja_Click"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -425,11 +424,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMRepimpresion_Click"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -444,11 +443,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMOpcionesAvanzadas_Click"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -483,11 +482,11 @@ Partial Public Class FPuntoVenta
             ProcesoError(Me, "Error: " & ex.Message)
             Dim objReporteError As New CLJSon.EnvioErrores
             objReporteError.clase = "FPuntoVenta"
-            objReporteError.codigoError = CStr(0)
+            objReporteError.codigoError = 0
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMActualizarInfo_Click"
-            objReporteError.tipoExcepcion = CStr(2)
+            objReporteError.tipoExcepcion = 2
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -528,7 +527,7 @@ Partial Public Class FPuntoVenta
                     objErrores.descripcion = JsonArray("mensaje").ToString
                     objErrores.key = ApiKey
                     objErrores.metodo = "getMapaCoordenadas (WS)"
-                    objErrores.tipoExcepcion = CStr(1)
+                    objErrores.tipoExcepcion = 1
                     objErrores.request = JsonConvert.SerializeObject(objMapa)
                     objErrores.response = JsonArray.ToString
                     envioError(objErrores)
@@ -669,7 +668,7 @@ Partial Public Class FPuntoVenta
         Dim byteBuffer As Byte()
         Dim B64String As String
 
-        Dim ms As New IO.MemoryStream
+        Dim ms As IO.MemoryStream
 
         ' A '+' that became a space in transit would break decoding, so spaces are turned back
         ' into '+'. Text that is still not valid Base64 throws, and PintarImagen's Catch then
@@ -680,8 +679,7 @@ Partial Public Class FPuntoVenta
 
         ' Image.FromStream needs its stream to stay open for as long as the Image is used, so the
         ' MemoryStream is left undisposed here.
-        Dim imagen As Image = Image.FromStream(ms)
-        Return imagen
+        Return Image.FromStream(ms)
     End Function
 
 #End Region

@@ -109,11 +109,9 @@ Partial Public Class FPuntoVenta
     Private Sub CalcularPrecio(Opcion As String)
         Try
             Dim FilasCount = DGVPedido.Rows.GetRowCount(DataGridViewElementStates.Selected)
-            Dim FilasId As Integer = 0
             If FilasCount > 0 Then
                 ' Backwards, so removing a line that reaches zero leaves the lines still to go.
                 For UnicaFila As Integer = FilasCount - 1 To 0 Step -1
-                    FilasId = DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_FilasId").Value
                     ' A positive Pedido_FuncionesId marks an event ticket line. Any other line is
                     ' priced as a package.
                     If DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_FuncionesId").Value > 0 Then
@@ -185,10 +183,8 @@ Partial Public Class FPuntoVenta
     Private Sub CalcularPrecioCortesia()
         Try
             Dim FilasCount = DGVPedido.Rows.GetRowCount(DataGridViewElementStates.Selected)
-            Dim FilasId As Integer = 0
             If FilasCount > 0 Then
                 For UnicaFila As Integer = 0 To FilasCount - 1
-                    FilasId = DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_FilasId").Value
                     If DGVPedido.Rows(DGVPedido.SelectedRows(UnicaFila).Index).Cells("Pedido_FuncionesId").Value > 0 Then
 
                     Else
@@ -293,7 +289,6 @@ Partial Public Class FPuntoVenta
             If DGVPedido.Rows.Count > 0 Then
                 Dim FilasCount = DGVPedido.Rows.GetRowCount(DataGridViewElementStates.Selected)
                 Dim index As Integer = DGVPedido.CurrentRow.Index
-                Dim FilasId As Integer = 0
                 ' CalcularPrecio("Quitar") runs once per unit of the current row's quantity, e.g.
                 ' three passes for quantity 3. Each pass lowers and reprices the selected rows.
                 For fila As Integer = 1 To DGVPedido.Rows(index).Cells("Pedido_Cantidad").Value.ToString()

@@ -314,7 +314,6 @@ Namespace Punto_Venta
         End Sub
 
         Public Function PedidoSoloReservado() As Boolean
-            Dim rtn As Boolean = False
             Dim cont As Integer = 0
             For i As Integer = 0 To DGVPedido.Rows.Count - 1
                 If DGVPedido.Rows(i).Cells("Pedido_VentasBolTip").Value.ToString() = "RESERVADO" Then
@@ -323,11 +322,7 @@ Namespace Punto_Venta
             Next
 
             ' An empty grid gives 0 = 0, so an order with no rows counts as reserved only.
-            If cont = DGVPedido.Rows.Count Then
-                rtn = True
-            End If
-
-            Return rtn
+            Return cont = DGVPedido.Rows.Count
         End Function
 #End Region
 

@@ -230,12 +230,10 @@ Partial Public Class FPuntoVenta
     End Function
 
     Private Function Reservar(ByVal json As String) As String
-        Dim resultado As String = WSAutenticacion.WebService.reservarBoletos(json)
-        Return resultado
+        Return WSAutenticacion.WebService.reservarBoletos(json)
     End Function
 
     Private Function getPedido() As String
-        Dim String_ As String
         Dim Pedido As PedidoItem()
         Dim Paquetes As PaqueteItem()
         Dim Pedidos As String
@@ -244,8 +242,7 @@ Partial Public Class FPuntoVenta
         Pedidos = getPedidoJson(Pedido, Paquetes)
         ' The null values of the serialized order are removed before it is encrypted.
         Pedidos = QuitarNulos(Pedidos)
-        String_ = Cifrar.Encriptar_AES(Pedidos, Key)
-        Return String_
+        Return Cifrar.Encriptar_AES(Pedidos, Key)
     End Function
 
     Private Function getPrePedido() As PedidoItem()
@@ -352,7 +349,6 @@ Partial Public Class FPuntoVenta
 
     Private Function getPedidoJson(ByVal Pedido As PedidoItem(), ByVal Paquetes As PaqueteItem()) As String
         Dim ObjPedido As Pedido
-        Dim Pedidos As String
         ObjPedido = New Pedido
         ObjPedido.key = ApiKey
         ' Grupo is sent as 1 or 0 rather than as a Boolean.
@@ -362,8 +358,7 @@ Partial Public Class FPuntoVenta
         ' BFinalizar_Click then reports it.
         ObjPedido.Total = CSng(TBTotal.Text)
         ObjPedido.Paquetes = Paquetes
-        Pedidos = JsonConvert.SerializeObject(ObjPedido)
-        Return Pedidos
+        Return JsonConvert.SerializeObject(ObjPedido)
     End Function
 
     Sub ElimiarControles()
@@ -404,9 +399,8 @@ Partial Public Class FPuntoVenta
             ' Zone buttons are built only when both an event and a function are selected.
             If CBEvento.SelectedValue > 0 And CBFuncion.SelectedValue > 0 Then
 
-                Dim cont1, cont2 As Integer
+                Dim cont2 As Integer
                 Dim i As Integer
-                cont1 = 10
                 cont2 = 0
                 i = 0
 
@@ -457,7 +451,7 @@ Partial Public Class FPuntoVenta
                         Botones.Left = (Botones.Width + 10) * cont2
                         ' The shown price is the ticket cost plus the service charge. For example,
                         ' 250 and 25.5 show as $275.50.
-                        Dim costo1 As Decimal = Convert.ToDecimal(CStr(CStr((CDbl(myArray(k).Item("ZonasCosBol").ToString)) + (CDbl(myArray(k).Item("ZonasCarSer").ToString)))))
+                        Dim costo1 As Decimal = Convert.ToDecimal(CDbl(myArray(k).Item("ZonasCosBol").ToString) + CDbl(myArray(k).Item("ZonasCarSer").ToString))
                         Dim costo As String = costo1.ToString("N2")
                         ' If the zone has no disponibles value, ToString on the missing item
                         ' throws. The label is then built without the availability count.

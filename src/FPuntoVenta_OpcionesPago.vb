@@ -318,8 +318,7 @@ Public Class FPuntoVenta_OpcionesPago
             .Total = CSng(FPuntoVenta.TBTotal.Text)
             .Paquetes = Paquetes
         End With
-        getPedidoJson = JsonConvert.SerializeObject(PedidoVenta)
-        Return getPedidoJson
+        Return JsonConvert.SerializeObject(PedidoVenta)
     End Function
 
     ''' <summary>
@@ -334,11 +333,7 @@ Public Class FPuntoVenta_OpcionesPago
             .referencia = referencia
         End With
 
-        Dim Json_LibPedido As String
-        Json_LibPedido = JsonConvert.SerializeObject(LibPedidoJson)
-
-        Dim RespuestaWS As String = WSAutenticacion.WebService.liberaLugaresPV(Cifrar.Encriptar_AES(Json_LibPedido, Key))
-        Return RespuestaWS
+        Return WSAutenticacion.WebService.liberaLugaresPV(Cifrar.Encriptar_AES(JsonConvert.SerializeObject(LibPedidoJson), Key))
     End Function
 
     ''' <summary>

@@ -14,8 +14,7 @@ Namespace Punto_Venta
         Protected Function queryFunciones() As DataView
             ' The date match compares the first 10 characters, so fechaSeleccionada must use the
             ' same format.
-            Dim dv = New DataView(dtFuncion, "(EventoId=" & eventoId & " OR EventoId=0)" & " AND SUBSTRING(FuncionesFecHor, 1, 10) = '" & fechaSeleccionada & "'", "EventoId", DataViewRowState.CurrentRows)
-            Return dv
+            Return New DataView(dtFuncion, "(EventoId=" & eventoId & " OR EventoId=0)" & " AND SUBSTRING(FuncionesFecHor, 1, 10) = '" & fechaSeleccionada & "'", "EventoId", DataViewRowState.CurrentRows)
         End Function
         Sub Filter()
             Dim dr() As DataRow = dtFuncion.Select("EventoId='0'")

@@ -359,13 +359,9 @@ Module ModPrincipal
     ''' <remarks></remarks>
     Public Function ValidarPublicado(RutaApp As String) As Integer
 
-        Dim Resul As Integer = 0
-
         ' InStr gives a 1-based position or 0, case-insensitive, so any nonzero result means the
         ' path contains "\bin". For example, "C:\App\bin\Debug" gives 7.
-        Resul = InStr(RutaApp, "\bin", CompareMethod.Text)
-
-        Return Resul
+        Return InStr(RutaApp, "\bin", CompareMethod.Text)
 
     End Function
 
@@ -518,9 +514,7 @@ Module ModPrincipal
 
         ' Key must already be loaded by CargarKey. The same Key decrypts responses in
         ' strRespuestatoJson and envioError.
-        Dim strCifrar As String = Cifrar.Encriptar_AES(strJSON, Key)
-
-        Return strCifrar
+        Return Cifrar.Encriptar_AES(strJSON, Key)
     End Function
 
     ''' <summary>
@@ -542,7 +536,6 @@ Module ModPrincipal
     ''' <remarks></remarks>
     Friend Function getVentaJson(ByVal ref As String, ByVal voucher As String, ByVal formPago As String, ByVal TipoExclusivo As Integer) As String
         Dim venta As New Venta
-        Dim ventaJson As String = Nothing
 
         venta.referencia = ref
         ' ApiKey stays an empty string until it is assigned elsewhere.
@@ -551,8 +544,7 @@ Module ModPrincipal
         venta.FormaPago = formPago
         venta.TipoExclusivo = TipoExclusivo
 
-        ventaJson = JsonConvert.SerializeObject(venta)
-        Return ventaJson
+        Return JsonConvert.SerializeObject(venta)
     End Function
 
     Friend Function strRespuestatoJson(ByVal res As String) As JObject
@@ -562,8 +554,7 @@ Module ModPrincipal
     End Function
 
     Friend Function InsertarVenta(ByVal venta As String) As String
-        Dim ventaRespuesta = WSAutenticacion.WebService.insertarVenta(venta)
-        Return ventaRespuesta
+        Return WSAutenticacion.WebService.insertarVenta(venta)
     End Function
 
     Public Function ExisteExclusivo(Pedido As DataGridView) As Integer
@@ -633,7 +624,6 @@ Module ModPrincipal
 
     Friend Function verCalendario() As Boolean
 
-        Dim res As Boolean
         Dim calendar As Boolean = False
 
         Try
@@ -641,11 +631,10 @@ Module ModPrincipal
             ' missing, which converts to False. SetValue stores the Boolean as the text "True" or
             ' "False", which converts back.
             calendar = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\CalendarioTaquilla", "calendario", calendar)
-            res = calendar
         Catch ex As Exception
             Return False
         End Try
-        Return res
+        Return calendar
     End Function
 
     Friend Sub cambiarOpcionVerCalendario(checked As Boolean)
@@ -678,16 +667,14 @@ Module ModPrincipal
 
     Friend Function escanearBoletos() As Boolean
 
-        Dim res As Boolean
         Dim escaneartaquilla As Boolean = False
 
         Try
             escaneartaquilla = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\EscanearEnTaquilla", "escaneartaquilla", escaneartaquilla)
-            res = escaneartaquilla
         Catch ex As Exception
             Return False
         End Try
-        Return res
+        Return escaneartaquilla
     End Function
 
     Friend Sub cambiarOpcionEscanearEnTaquilla(checked As Boolean)
