@@ -20,7 +20,7 @@ Namespace Punto_Venta
             Return New DateTime(currentDate.Year, currentDate.Month, currentDate.Day)
         End Function
         Protected Sub setData()
-            ' A missing selection converts to 0, which exiteEvento treats as no event.
+            ' A missing selection converts to 0, which existeEvento treats as no event.
             filtrarFunciones.eventoId = FPuntoVenta.CBEvento.SelectedValue
         End Sub
         Public Sub setDataTable(table As DataTable)
@@ -35,7 +35,7 @@ Namespace Punto_Venta
         Private Sub changeDate(sender As Object, e As DateRangeEventArgs)
             filtrarFunciones.fechaSeleccionada = e.Start.ToString("yyyy-MM-dd")
             setData()
-            If filtrarFunciones.exiteEvento() AndAlso filtrarFunciones.dtFuncion IsNot Nothing Then
+            If filtrarFunciones.existeEvento() AndAlso filtrarFunciones.dtFuncion IsNot Nothing Then
                 filtrarFunciones.buscarFunciones()
                 If filtrarFunciones.existenFunciones() Then
                     callback(AddressOf FPuntoVenta.llenarComboFuncionesCalendario)

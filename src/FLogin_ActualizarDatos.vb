@@ -199,11 +199,11 @@ Public Class FLogin_ActualizarDatos
         FPuntoVenta.DGVPaquete.Rows.Clear()
         FPuntoVenta.DGVPedido.Rows.Clear()
         FPuntoVenta.TBDescripcion.Text = ""
-        Call ElimiarControles()
+        Call EliminarControles()
 
     End Sub
 
-    Private Sub ElimiarControles()
+    Private Sub EliminarControles()
         Dim Controles As Control
         ' Goes backwards because removing a control shifts the indexes of the controls after it.
         For i As Integer = FPuntoVenta.TPExpress.Controls.Count - 1 To 0 Step -1

@@ -13,7 +13,7 @@ Namespace Punto_Venta
 Partial Public Class FPuntoVenta
     Inherits System.Windows.Forms.Form
 
-    Private Sub BWEspera_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
+    Private Sub BWCargando_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
         Try
             BWCargando.CancelAsync()
             BWCargando.Dispose()
@@ -149,7 +149,7 @@ Partial Public Class FPuntoVenta
             CBFuncion.DisplayMember = "FuncionesTexto"
             CBFuncion.ValueMember = "FuncionesId"
 
-            ElimiarControles()
+            EliminarControles()
             TCSeleccion.SelectTab(TPExpress)
 
             If verCalendario() Then
@@ -196,7 +196,7 @@ Partial Public Class FPuntoVenta
             CBFuncion.ValueMember = "FuncionesId"
             If Not ObjListFn Is Nothing Then
                 ObjListFn.setFunciones(funciones)
-                ElimiarControles()
+                EliminarControles()
                 TCSeleccion.SelectTab(TPExpress)
                 If ObjListFn.getCount() = 2 Then
                     ObjListFn.defaultPosition(1)

@@ -182,14 +182,14 @@ Partial Public Class FPuntoVenta
 
     Private Sub BMas_Click(sender As Object, e As EventArgs) Handles BMas.Click
         TamTot += TamCelda
-        TamTotFuente += TamFuenteCelta
+        TamTotFuente += TamFuenteCelda
         TamañoAsientos()
     End Sub
 
     Private Sub BMenos_Click(sender As Object, e As EventArgs) Handles BMenos.Click
-        If TamTot > TamCelda + TamFuenteCelta Then
+        If TamTot > TamCelda + TamFuenteCelda Then
             TamTot -= TamCelda
-            TamTotFuente -= TamFuenteCelta
+            TamTotFuente -= TamFuenteCelda
             TamañoAsientos()
         End If
     End Sub
@@ -211,7 +211,7 @@ Partial Public Class FPuntoVenta
             Tiempo()
             LimpiarCalculadora()
             AgregarEvento(CBEvento.SelectedValue, CBFuncion.SelectedValue, ZonaIdSelect, SubZonaIdSelect, FilasId, LugaresId, Lugar,
-                          ObtnerCostoEvento(ZonasSelect, "Costo Boleto", ZonaIdSelect), ObtnerCostoEvento(ZonasSelect, "Cargo Servicio", ZonaIdSelect),
+                          ObtenerCostoEvento(ZonasSelect, "Costo Boleto", ZonaIdSelect), ObtenerCostoEvento(ZonasSelect, "Cargo Servicio", ZonaIdSelect),
                           CBEvento.SelectedText, e.RowIndex, e.ColumnIndex, "NORMAL", "Boleto Normal", Estatus)
             CargarPedido()
             ObtenerTotal()
@@ -320,7 +320,7 @@ Partial Public Class FPuntoVenta
                         CrearControles()
                     Else
                         EstatusFuncion = ""
-                        ElimiarControles()
+                        EliminarControles()
                     End If
 
                     TBDescripcion.Text = J("FuncionesInfo").ToString
@@ -328,7 +328,7 @@ Partial Public Class FPuntoVenta
 
                 Next
             Else
-                ElimiarControles()
+                EliminarControles()
             End If
 
         Catch ex As Exception
@@ -508,11 +508,11 @@ Partial Public Class FPuntoVenta
 
         End Try
     End Sub
-    Private Sub CBEvento_KeyUp(sender As Object, e As KeyEventArgs) Handles CBEvento2.KeyUp
+    Private Sub CBEvento2_KeyUp(sender As Object, e As KeyEventArgs) Handles CBEvento2.KeyUp
 
     End Sub
 
-    Private Sub CBEvento_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CBEvento2.SelectionChangeCommitted
+    Private Sub CBEvento2_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CBEvento2.SelectionChangeCommitted
         Try
 
 

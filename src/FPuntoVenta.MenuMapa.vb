@@ -570,12 +570,12 @@ Partial Public Class FPuntoVenta
 
     Private Sub PintarSubZonas(zona As Integer, subzona As Integer, coordenadas As Object)
         Try
-            Dim codigo As Point() = getPuntos(coordenadas)
+            Dim contorno As Point() = getPuntos(coordenadas)
 
             Dim zp As New ZonaMapa
             zp.zona = zona
             zp.subzona = subzona
-            zp.p = codigo
+            zp.p = contorno
             ' The polygon is stored before it is drawn, so it stays in puntos even if drawing
             ' fails.
             puntos.Add(zp)
@@ -583,7 +583,7 @@ Partial Public Class FPuntoVenta
             ' In GDI+, a pen width of 0 always draws one pixel wide.
             Dim MyPen As New Pen(Color.Black, 0)
             Dim grafico As Graphics = PanelCanvas.CreateGraphics
-            grafico.DrawPolygon(MyPen, codigo)
+            grafico.DrawPolygon(MyPen, contorno)
             grafico.Dispose()
             MyPen.Dispose()
 

@@ -239,9 +239,9 @@ Partial Public Class FPuntoVenta
         Dim Zonas As String = DSet.Tables("DTZonas").Select("EventoId='" & EventoId & "' AND FuncionesId='" & FuncionesId & "'")(0)("Zonas").ToString
         Select Case Opcion
             Case "Costo Boleto"
-                ObtenerPrecioEvento = ObtnerCostoEvento(Zonas, Opcion, ZonasId)
+                ObtenerPrecioEvento = ObtenerCostoEvento(Zonas, Opcion, ZonasId)
             Case "Cargo Servicio"
-                ObtenerPrecioEvento = ObtnerCostoEvento(Zonas, Opcion, ZonasId)
+                ObtenerPrecioEvento = ObtenerCostoEvento(Zonas, Opcion, ZonasId)
             Case Else
 
         End Select

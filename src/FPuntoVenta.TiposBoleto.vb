@@ -217,7 +217,7 @@ Namespace Punto_Venta
         Private Sub setAllBoletos(tipo As String)
             Try
 
-                Dim index_cortesia As Integer = DGVPedido.Columns("Pedido_VentasBolTip").Index
+                Dim index_ventas_bol_tip As Integer = DGVPedido.Columns("Pedido_VentasBolTip").Index
                 Dim index_tipo_boleto As Integer = DGVPedido.Columns("Pedido_TipoBoleto").Index
                 Dim index_subtotal As Integer = DGVPedido.Columns("Pedido_SubTotal").Index
                 Dim index_filaId As Integer = DGVPedido.Columns("Pedido_FilasId").Index
@@ -231,7 +231,7 @@ Namespace Punto_Venta
                                 ' Same rule as the single-row case: rows with a discount never
                                 ' become courtesy or exclusive.
                                 If DGVPedido.Rows(row.Index).Cells("Pedido_Descuento").Value = "0" Then
-                                    row.Cells(index_cortesia).Value = tipo
+                                    row.Cells(index_ventas_bol_tip).Value = tipo
 
                                     'Validamos si tiene un SubTotal, este cambiara a cero'
                                     If row.Cells(index_subtotal).Value <> "0" Then
@@ -247,7 +247,7 @@ Namespace Punto_Venta
                                     ' Rows without a seat row id (Pedido_FilasId "0") cannot be
                                     ' reserved.
                                     If DGVPedido.Rows(row.Index).Cells(index_filaId).Value <> "0" Then
-                                        row.Cells(index_cortesia).Value = tipo
+                                        row.Cells(index_ventas_bol_tip).Value = tipo
 
                                         'Validamos si tiene un SubTotal, este cambiara a cero'
                                         If row.Cells(index_subtotal).Value <> "0" Then
@@ -261,7 +261,7 @@ Namespace Punto_Venta
                                 End If
                             Case Else
                                 If tipo <> "NORMAL" Then
-                                    row.Cells(index_cortesia).Value = tipo
+                                    row.Cells(index_ventas_bol_tip).Value = tipo
 
                                     If DGVPedido.Rows(row.Index).Cells("Pedido_Descuento").Value = "0" Then
                                         If row.Cells(index_subtotal).Value = "0" Then
@@ -275,7 +275,7 @@ Namespace Punto_Venta
 
                                     setImagenBoleto(tipo, DGVPedido.Rows(row.Index).Cells(index_tipo_boleto))
                                 Else
-                                    row.Cells(index_cortesia).Value = tipo
+                                    row.Cells(index_ventas_bol_tip).Value = tipo
 
                                     If row.Cells(index_subtotal).Value = "0" Then
                                         row.Selected = True
@@ -378,7 +378,7 @@ Namespace Punto_Venta
         End Sub
 
 #Region "BackGround"
-        Private Sub BWEspera_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWCargando.DoWork
+        Private Sub BWCargando_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWCargando.DoWork
             Try
                 ' The loading dialog is kept in Cargando so the form holds a reference to it while
                 ' it is open. It runs on this thread; DetenerCargando closes it through Invoke, or,

@@ -17,21 +17,21 @@ Partial Public Class FPuntoVenta
     Private Sub BFinalizar_Click(sender As Object, e As EventArgs) Handles BFinalizar.Click
         Dim json As String
         Dim exito As Boolean
-        Dim error_ As Integer
+        Dim fallos As Integer
         Dim metodoError As String
         Dim respuesta2 As JObject = Nothing
         Dim ErrorTB As EnvioErrores
         Dim respuestaTB As String
         Dim FormOP As New FPuntoVenta_OpcionesPago
-        Dim error_prev As Boolean
+        Dim errorServidor As Boolean
         Dim objBoleto As JObject
         json = String.Empty
-        error_prev = False
+        errorServidor = False
         metodoError = String.Empty
         ErrorTB = New EnvioErrores
         respuestaTB = String.Empty
         ' Integer Nothing is 0, so this counter starts at zero.
-        error_ = Nothing
+        fallos = Nothing
 
         Try
 
@@ -40,7 +40,7 @@ Partial Public Class FPuntoVenta
                 json = getPedido()
 
                 ' Every path that handles the order ends in Exit Do. A false result here adds one
-                ' to error_ and calls PeticionWS again. error_ reaches 3 only when the loop runs
+                ' to fallos and calls PeticionWS again. fallos reaches 3 only when the loop runs
                 ' out of tries without a success.
                 exito = PeticionWS(Me)
                 Do
@@ -52,7 +52,7 @@ Partial Public Class FPuntoVenta
 
 
                             ' A codigo of 0 means the reservation succeeded. Any other codigo is
-                            ' raised with error_prev set, so it is reported as a server rejection.
+                            ' raised with errorServidor set, so it is reported as a server rejection.
                             respuestaTB = Reservar(json)
                             Respuesta = strRespuestatoJson(respuestaTB)
 
@@ -81,10 +81,10 @@ Partial Public Class FPuntoVenta
 
 
                                 Else
-                                    ' error_prev and metodoError make the catch block log which
+                                    ' errorServidor and metodoError make the catch block log which
                                     ' web service call failed. They also make it report
                                     ' tipoExcepcion 1 instead of 2.
-                                    error_prev = True
+                                    errorServidor = True
                                     metodoError = "reservarBoletos (WS)"
                                     Throw New Exception(Respuesta("mensaje").ToString)
                                 End If
@@ -130,7 +130,7 @@ Partial Public Class FPuntoVenta
                                             End If
 
                                         Else
-                                            error_prev = True
+                                            errorServidor = True
                                             metodoError = "insertarVenta (WS)"
                                             Throw New Exception(respuesta2("mensaje").ToString)
                                         End If
@@ -140,7 +140,7 @@ Partial Public Class FPuntoVenta
                                     ActualizarPedido()
 
                                 Else
-                                    error_prev = True
+                                    errorServidor = True
                                     metodoError = "reservarBoletos (WS)"
                                     Throw New Exception(Respuesta("mensaje").ToString)
                                 End If
@@ -154,12 +154,12 @@ Partial Public Class FPuntoVenta
                     End If
 
                     ' This check runs again only after a failed result, and at most three times in all.
-                    error_ += 1
-                    If error_ < 3 Then exito = PeticionWS(Me)
-                Loop While error_ <= 2
+                    fallos += 1
+                    If fallos < 3 Then exito = PeticionWS(Me)
+                Loop While fallos <= 2
 
                 DetenerCargando()
-                If error_ = 3 Then
+                If fallos = 3 Then
                     Throw New Exception("NO SE PODRA REALIZAR LA OPCION DE PAGO")
                 End If
 
@@ -197,8 +197,8 @@ Partial Public Class FPuntoVenta
             ErrorTB.codigoError = 0
             ErrorTB.descripcion = ex.Message
             ErrorTB.key = ApiKey
-            ErrorTB.metodo = IIf(error_prev = True, "BFinalizar_Click: " + metodoError, "BFinalizar_Click")
-            ErrorTB.tipoExcepcion = IIf(error_prev = True, 1, 2)
+            ErrorTB.metodo = IIf(errorServidor = True, "BFinalizar_Click: " + metodoError, "BFinalizar_Click")
+            ErrorTB.tipoExcepcion = IIf(errorServidor = True, 1, 2)
             ErrorTB.request = Cifrar.Desencriptar_AES(json, Key)
             ErrorTB.response = IIf(Not IsNothing(respuestaTB), Cifrar.Desencriptar_AES(respuestaTB, Key), "")
             If Not IsNothing(Respuesta) Then
@@ -219,14 +219,14 @@ Partial Public Class FPuntoVenta
     ''' Returns True as soon as one row is NORMAL. An empty grid returns False.
     ''' </summary>
     Public Function VerificarTiposBoleto() As Boolean
-        Dim Reservado As Boolean = False
+        Dim ExisteNormal As Boolean = False
         For i = 0 To DGVPedido.Rows.Count - 1
             If DGVPedido.Rows(i).Cells("Pedido_VentasBolTip").Value.ToString = "NORMAL" Then
-                Reservado = True
+                ExisteNormal = True
                 Exit For
             End If
         Next
-        Return Reservado
+        Return ExisteNormal
     End Function
 
     Private Function Reservar(ByVal json As String) As String
@@ -361,7 +361,7 @@ Partial Public Class FPuntoVenta
         Return JsonConvert.SerializeObject(ObjPedido)
     End Function
 
-    Sub ElimiarControles()
+    Sub EliminarControles()
         Try
 
             Dim ctr As Control
@@ -383,7 +383,7 @@ Partial Public Class FPuntoVenta
             errores.codigoError = 0
             errores.descripcion = ex.Message
             errores.key = ApiKey
-            errores.metodo = "ElimiarControles"
+            errores.metodo = "EliminarControles"
             errores.tipoExcepcion = 2
             errores.request = ""
             errores.response = ""
@@ -410,9 +410,9 @@ Partial Public Class FPuntoVenta
                     ' reads prices from ZonasSelect.
                     ZonasSelect = r("Zonas").ToString
                 Next
-                Dim myArray As JArray = JsonConvert.DeserializeObject(ZonasSelect)
+                Dim Zonas As JArray = JsonConvert.DeserializeObject(ZonasSelect)
 
-                ElimiarControles()
+                EliminarControles()
 
                 Botones.Left = 0
 
@@ -421,8 +421,8 @@ Partial Public Class FPuntoVenta
                 ' that stays assigned to Botones. WithEvents moves the Handles link to each newly
                 ' assigned button. So the Handles link always ends on the hidden button, and no
                 ' visible button runs Boton_click twice through both Handles and AddHandler.
-                For k = 0 To myArray.Count
-                    If k = myArray.Count Then
+                For k = 0 To Zonas.Count
+                    If k = Zonas.Count Then
                         Botones = New Button
                         Botones.Left = 0
                         Botones.Height = 100
@@ -451,20 +451,20 @@ Partial Public Class FPuntoVenta
                         Botones.Left = (Botones.Width + 10) * cont2
                         ' The shown price is the ticket cost plus the service charge. For example,
                         ' 250 and 25.5 show as $275.50.
-                        Dim costo1 As Decimal = Convert.ToDecimal(CDbl(myArray(k).Item("ZonasCosBol").ToString) + CDbl(myArray(k).Item("ZonasCarSer").ToString))
+                        Dim costo1 As Decimal = Convert.ToDecimal(CDbl(Zonas(k).Item("ZonasCosBol").ToString) + CDbl(Zonas(k).Item("ZonasCarSer").ToString))
                         Dim costo As String = costo1.ToString("N2")
                         ' If the zone has no disponibles value, ToString on the missing item
                         ' throws. The label is then built without the availability count.
                         Try
-                            Botones.Text = myArray(k).Item("ZonasAli").ToString + vbCr + "$" + costo + vbCr + myArray(k).Item("disponibles").ToString + " disp. "
+                            Botones.Text = Zonas(k).Item("ZonasAli").ToString + vbCr + "$" + costo + vbCr + Zonas(k).Item("disponibles").ToString + " disp. "
                         Catch ex As Exception
-                            Botones.Text = myArray(k).Item("ZonasAli").ToString + vbCr + "$" + costo
+                            Botones.Text = Zonas(k).Item("ZonasAli").ToString + vbCr + "$" + costo
                         End Try
 
-                        Botones.Name = myArray(k).Item("ZonasAli").ToString + k.ToString
+                        Botones.Name = Zonas(k).Item("ZonasAli").ToString + k.ToString
                         ' Tag holds the ZonasId token. Boton_click turns it back into an Integer
                         ' with CInt.
-                        Botones.Tag = myArray(k).Item("ZonasId")
+                        Botones.Tag = Zonas(k).Item("ZonasId")
                         Botones.Font = New Font("Microsoft Sans Serif", 13)
                         AddHandler Botones.Click, AddressOf Boton_click
                         TPExpress.Controls.Add(Botones)
@@ -500,8 +500,8 @@ Partial Public Class FPuntoVenta
 
             AgregarEvento(CBEvento.SelectedValue, CBFuncion.SelectedValue,
                           CType(sender, Button).Tag.ToString, "0", "0", "0", "0",
-                          ObtnerCostoEvento(ZonasSelect, "Costo Boleto", CInt(CType(sender, Button).Tag.ToString)),
-                          ObtnerCostoEvento(ZonasSelect, "Cargo Servicio", CInt(CType(sender, Button).Tag.ToString)),
+                          ObtenerCostoEvento(ZonasSelect, "Costo Boleto", CInt(CType(sender, Button).Tag.ToString)),
+                          ObtenerCostoEvento(ZonasSelect, "Cargo Servicio", CInt(CType(sender, Button).Tag.ToString)),
                           CBEvento.SelectedText, "0", "0", "NORMAL", "Boleto Normal", "NORMAL")
             ObtenerTotal()
         Catch ex As Exception
@@ -526,18 +526,18 @@ Partial Public Class FPuntoVenta
     ''' Parses Cadena on every call, so one click parses it twice. Returns 0 when no zone matches,
     ''' and the last matching entry wins. An Opcion other than the two listed also returns 0.
     ''' </summary>
-    Function ObtnerCostoEvento(ByVal Cadena As String, ByVal Opcion As String, ByVal ZonasId As Integer) As Double
+    Function ObtenerCostoEvento(ByVal Cadena As String, ByVal Opcion As String, ByVal ZonasId As Integer) As Double
         Dim Costo As Double = 0
-        Dim myArray As JArray = JsonConvert.DeserializeObject(Cadena)
-        For k = 0 To myArray.Count - 1
+        Dim Zonas As JArray = JsonConvert.DeserializeObject(Cadena)
+        For k = 0 To Zonas.Count - 1
             Select Case Opcion
                 Case "Costo Boleto"
-                    If ZonasId = CInt(myArray(k).Item("ZonasId").ToString) Then
-                        Costo = Convert.ToDouble(myArray(k).Item("ZonasCosBol").ToString)
+                    If ZonasId = CInt(Zonas(k).Item("ZonasId").ToString) Then
+                        Costo = Convert.ToDouble(Zonas(k).Item("ZonasCosBol").ToString)
                     End If
                 Case "Cargo Servicio"
-                    If ZonasId = CInt(myArray(k).Item("ZonasId").ToString) Then
-                        Costo = Convert.ToDouble(myArray(k).Item("ZonasCarSer").ToString)
+                    If ZonasId = CInt(Zonas(k).Item("ZonasId").ToString) Then
+                        Costo = Convert.ToDouble(Zonas(k).Item("ZonasCarSer").ToString)
                     End If
             End Select
         Next

@@ -67,7 +67,7 @@ Partial Public Class FPuntoVenta
             If verCalendario() Then visualizarCalendario(True)
             ' The handler is called directly with 0 as sender, so it must not rely on sender being
             ' the control.
-            CBEvento_SelectionChangeCommitted(0, e)
+            CBEvento2_SelectionChangeCommitted(0, e)
             Limpiar()
             TSesion.Enabled = True
             ' These widths are recorded once here, after the sign-in and update dialogs have
@@ -92,7 +92,7 @@ Partial Public Class FPuntoVenta
         End Try
     End Sub
 
-    Private Sub CBEvento_DropDown(sender As Object, e As EventArgs) Handles CBEvento2.DropDown
+    Private Sub CBEvento2_DropDown(sender As Object, e As EventArgs) Handles CBEvento2.DropDown
         ' This is set on every opening, so the list is always 700 pixels tall.
         CBEvento2.DropDownHeight = 700
     End Sub
@@ -132,7 +132,7 @@ Partial Public Class FPuntoVenta
 
     Private Sub AgregarPaquete(PaqueteId As Integer, Precio As Double, PaqueteNom As String, CargoPorServicio As Double)
         Try
-            Dim AbrioBufetes As Boolean = False
+            Dim ExistePaquete As Boolean = False
             ' Pedido_EventoId holds the package id. Each package has at most one row, and repeats
             ' raise its quantity.
             For i As Integer = 0 To DGVPedido.Rows.Count - 1
@@ -141,11 +141,11 @@ Partial Public Class FPuntoVenta
                     ' The subtotal is recomputed from the price passed in. For example, a quantity
                     ' of 2 at 150 becomes 3, giving 450.
                     DGVPedido.Rows(i).Cells("Pedido_SubTotal").Value = CDbl(DGVPedido.Rows(i).Cells("Pedido_Cantidad").Value) * Precio
-                    AbrioBufetes = True
+                    ExistePaquete = True
                     Exit For
                 End If
             Next
-            If Not (AbrioBufetes) Then
+            If Not (ExistePaquete) Then
                 ' Values are placed by column position, so reordering the grid's columns moves
                 ' them.
                 DGVPedido.Rows.Add(PaqueteId, "0", "0", 1, PaqueteNom, "0", Precio, "0", "0")

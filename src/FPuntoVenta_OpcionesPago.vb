@@ -515,7 +515,7 @@ Public Class FPuntoVenta_OpcionesPago
     ''' DetenerCargando closes the form through Invoke, or, when it comes before the dialog is
     ''' shown, through the Shown handler.
     ''' </summary>
-    Private Sub BWEspera_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWCargando.DoWork
+    Private Sub BWCargando_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWCargando.DoWork
         Try
             Cargando = New CLCargando.FCargando
             Cargando.Texto = TextoCargando
@@ -524,7 +524,7 @@ Public Class FPuntoVenta_OpcionesPago
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub BWEspera_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+    Private Sub BWCargando_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
         Try
             BWCargando.CancelAsync()
             BWCargando.Dispose()

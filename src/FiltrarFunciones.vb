@@ -6,7 +6,7 @@ Namespace Punto_Venta
         Public Property funcionesFiltradas As DataView
         Sub buscarFunciones()
             ' Removes the previous placeholder so only one is ever in the table.
-            Filter()
+            quitarMarcador()
             ' The placeholder uses EventoId 0 and the selected date, so it passes the filter.
             dtFuncion.Rows.Add("0", "0", "SELECCIONAR FUNCION", fechaSeleccionada, "", "", "")
             funcionesFiltradas = queryFunciones()
@@ -16,7 +16,7 @@ Namespace Punto_Venta
             ' same format.
             Return New DataView(dtFuncion, "(EventoId=" & eventoId & " OR EventoId=0)" & " AND SUBSTRING(FuncionesFecHor, 1, 10) = '" & fechaSeleccionada & "'", "EventoId", DataViewRowState.CurrentRows)
         End Function
-        Sub Filter()
+        Sub quitarMarcador()
             Dim dr() As DataRow = dtFuncion.Select("EventoId='0'")
             For Each lRow As DataRow In dr
                 lRow.Delete()
@@ -26,7 +26,7 @@ Namespace Punto_Venta
             ' The placeholder always counts once.
             Return funcionesFiltradas.Count > 1 ''La posición cero contiene un valor por default
         End Function
-        Public Function exiteEvento() As Boolean
+        Public Function existeEvento() As Boolean
             Return eventoId > 0
         End Function
 

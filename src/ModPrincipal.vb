@@ -68,7 +68,7 @@ Module ModPrincipal
     ''' <remarks></remarks>
     Friend Const TamCelda As Integer = 10
 
-    Friend Const TamFuenteCelta As Integer = 2
+    Friend Const TamFuenteCelda As Integer = 2
 
     ''' <summary>
     ''' Carga una forma
@@ -686,7 +686,7 @@ Module ModPrincipal
 
     Friend Sub visualizarCalendario(visualizar As Boolean)
         If visualizar Then
-            customConstrolsPV()
+            customControlsPV()
             crearCalendario()
         Else
             FPuntoVenta.CBFuncion.Visible = True
@@ -720,7 +720,7 @@ Module ModPrincipal
         FPuntoVenta.Controls.Add(ObjListFn.listFunciones)
     End Sub
 
-    Friend Sub customConstrolsPV()
+    Friend Sub customControlsPV()
         FPuntoVenta.PCalculadora.Visible = False
 
         ' The selection tabs are moved from 188 to 255 and narrowed from 555 to 495 to make room

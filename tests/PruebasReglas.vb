@@ -57,7 +57,7 @@ Public Class PruebasReglas
         filtro.buscarFunciones()
         Assert.False(filtro.existenFunciones())
         filtro.eventoId = 0
-        Assert.False(filtro.exiteEvento())
+        Assert.False(filtro.existeEvento())
     End Sub
 
     <Fact>
