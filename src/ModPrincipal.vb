@@ -53,17 +53,17 @@ Module ModPrincipal
     Friend ObjListFn As ControlListaFn = Nothing
 
     ''' <summary>
-    ''' Columnas y filas del tama#o que requiera la terminal a 203 dpi ( 203 puntos por pulgada - 8 puntos por mil#metro)
+    ''' Columnas y filas del tamaño que requiera la terminal a 203 dpi ( 203 puntos por pulgada - 8 puntos por milímetro)
     ''' </summary>
     ''' <remarks></remarks>
     Friend Filas As Integer = 0
     Friend Columnas As Integer = 0
 
-    Friend TamTot As Integer = 25 '######
-    Friend TamTotFuente As Integer = 7 '####
+    Friend TamTot As Integer = 25
+    Friend TamTotFuente As Integer = 7
 
     ''' <summary>
-    ''' Tama#o de diez celdas
+    ''' Tamaño de diez celdas
     ''' </summary>
     ''' <remarks></remarks>
     Friend Const TamCelda As Integer = 10
@@ -93,7 +93,7 @@ Module ModPrincipal
 
     End Function
     ''' <summary>
-    ''' Obtiene el t#tulo de la forma
+    ''' Obtiene el título de la forma
     ''' </summary>
     ''' <param name="NombreForma"></param>
     ''' <returns></returns>
@@ -202,18 +202,18 @@ Module ModPrincipal
     End Sub
 
     ''' <summary>
-    ''' Verifica si un email es v#lido
+    ''' Verifica si un email es válido
     ''' </summary>
     ''' <param name="Email"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function Validar_Email(Email As String) As Boolean
-        '^$' ' insertado para hacer que el patr#n se aplique a toda la cadena.
-        '(...)*? ' para que el grupo 1 (grupos formado por los par#ntesis de apertura y cierre) pueda repetirse de cero a
-        'varias veces, lo que significa que aceptar#a formatos tipo:
+        '^$' ' insertado para hacer que el patrón se aplique a toda la cadena.
+        '(...)*? ' para que el grupo 1 (grupos formado por los paréntesis de apertura y cierre) pueda repetirse de cero a
+        'varias veces, lo que significa que aceptaría formatos tipo:
         '- abc.def
         '- abc.def.ghi
-        'y no aceptar#a formatos del tipo:
+        'y no aceptaría formatos del tipo:
         '- @ghi.com
         Return Regex.IsMatch(Email, ("^([\w-]+\.)*?[\w-]+@[\w-]+\.([\w-]+\.)*?[\w]+$"))
     End Function
@@ -316,7 +316,7 @@ Module ModPrincipal
     End Sub
 
     ''' <summary>
-    ''' Verifica si una Url es v?lida
+    ''' Verifica si una Url es válida
     ''' </summary>
     ''' <param name="Url"></param>
     ''' <returns></returns>
@@ -353,9 +353,9 @@ Module ModPrincipal
     End Sub
 
     ''' <summary>
-    ''' Esta funci#n valida si estas haciendo Debug sobre el proyecto
+    ''' Esta función valida si estas haciendo Debug sobre el proyecto
     ''' </summary>
-    ''' <returns>1 - Para Producci#n 0 - Desarrollo</returns>
+    ''' <returns>1 - Para Producción 0 - Desarrollo</returns>
     ''' <remarks></remarks>
     Public Function ValidarPublicado(RutaApp As String) As Integer
 
@@ -366,7 +366,7 @@ Module ModPrincipal
     End Function
 
     ''' <summary>
-    ''' Esta funci#n carga correctamente el DataSet desde ruta de desarrollo o producci#n
+    ''' Esta función carga correctamente el DataSet desde ruta de desarrollo o producción
     ''' </summary>
     ''' <remarks></remarks>
     Friend Sub CargarDSet()
@@ -482,7 +482,7 @@ Module ModPrincipal
 
     End Function
     ''' <summary>
-    ''' Obtiene la versi#n del sistema
+    ''' Obtiene la versión del sistema
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
@@ -498,7 +498,7 @@ Module ModPrincipal
     End Function
 
     ''' <summary>
-    ''' Retorna una petici#n lista para enviar al web service. Recibe como parametros el id de la Referencia y el  web service
+    ''' Retorna una petición lista para enviar al web service. Recibe como parametros el id de la Referencia y el  web service
     ''' </summary>
     ''' <param name="ref">id de la referencia</param>
     ''' <returns>string Venta</returns>
