@@ -127,7 +127,7 @@ Public Class FLogin_ActualizarDatos
                 ' exceptionWS is set only when the server answers with a non-zero code, so type 1
                 ' marks a server-reported error and type 2 marks any other failure.
                 .metodo = IIf(exceptionWS, "TActualizar_Tick: " & metodoActualWS, "TActualizar_Tick")
-                .tipoExcepcion = IIf(exceptionWS, 1, 2)
+                .tipoExcepcion = IIf(exceptionWS, TipoErrorEnvio.SP, TipoErrorEnvio.Controlado)
                 .request = IIf(dataPeticion <> String.Empty, Cifrar.Desencriptar_AES(dataPeticion, ModPrincipal.Key).ToString(), "")
                 .response = Cifrar.Desencriptar_AES(jsonResponse, ModPrincipal.Key)
             End With
@@ -143,7 +143,7 @@ Public Class FLogin_ActualizarDatos
                 .descripcion = ex.Message
                 .key = ApiKey
                 .metodo = IIf(exceptionWS, "TActualizar_Tick: " & metodoActualWS, "TActualizar_Tick")
-                .tipoExcepcion = IIf(exceptionWS, 1, 2)
+                .tipoExcepcion = IIf(exceptionWS, TipoErrorEnvio.SP, TipoErrorEnvio.Controlado)
                 .request = IIf(dataPeticion <> String.Empty, Cifrar.Desencriptar_AES(dataPeticion, ModPrincipal.Key).ToString(), "")
                 If Not IsNothing(datos) Then
                     .response = datos.ToString()

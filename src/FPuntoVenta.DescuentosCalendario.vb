@@ -235,7 +235,7 @@ Partial Public Class FPuntoVenta
                     .descripcion = ex.Message
                     .key = ApiKey
                     .metodo = "escanearBoleto()"
-                    .tipoExcepcion = 1
+                    .tipoExcepcion = TipoErrorEnvio.SP
                     .request = ticket.objectToString()
                     .response = ParseResponse.serializedObject(ticket.response)
                 End With

@@ -65,7 +65,7 @@ Partial Public Class FPuntoVenta
             objErrores.descripcion = ex.Message
             objErrores.key = ApiKey
             objErrores.metodo = "CargarPedido"
-            objErrores.tipoExcepcion = 2
+            objErrores.tipoExcepcion = TipoErrorEnvio.Controlado
             objErrores.request = ""
             objErrores.response = ""
             envioError(objErrores)
@@ -251,7 +251,7 @@ Partial Public Class FPuntoVenta
             objErrores.descripcion = ex.Message
             objErrores.key = ApiKey
             objErrores.metodo = "BRegresar_Click"
-            objErrores.tipoExcepcion = 2
+            objErrores.tipoExcepcion = TipoErrorEnvio.Controlado
             objErrores.request = ""
             objErrores.response = ""
             envioError(objErrores)
@@ -294,7 +294,7 @@ Partial Public Class FPuntoVenta
             objErrores.descripcion = ex.Message
             objErrores.key = ApiKey
             objErrores.metodo = "ActualizarPedido"
-            objErrores.tipoExcepcion = 2
+            objErrores.tipoExcepcion = TipoErrorEnvio.Controlado
             objErrores.request = ""
             objErrores.response = ""
             envioError(objErrores)
@@ -339,7 +339,7 @@ Partial Public Class FPuntoVenta
             objErrores.descripcion = ex.Message
             objErrores.key = ApiKey
             objErrores.metodo = "CBFuncion_SelectionChangeCommitted"
-            objErrores.tipoExcepcion = 2
+            objErrores.tipoExcepcion = TipoErrorEnvio.Controlado
             objErrores.request = ""
             objErrores.response = ""
             envioError(objErrores)

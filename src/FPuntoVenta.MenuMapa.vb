@@ -75,7 +75,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "AgregarEvento"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -116,7 +116,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "Limpiar"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -148,7 +148,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "BImprimirWeb_Click"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -173,7 +173,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "ImprimirWeb"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -192,7 +192,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "FPuntoVenta_MouseMove"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -222,7 +222,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSesion_Tick"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -240,7 +240,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSesion_Tick"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -282,7 +282,7 @@ Partial Public Class FPuntoVenta
                     objErrores.descripcion = objResultado("mensaje")
                     objErrores.key = ApiKey
                     objErrores.metodo = "impresionWeb (WS)"
-                    objErrores.tipoExcepcion = 1
+                    objErrores.tipoExcepcion = TipoErrorEnvio.SP
                     objErrores.request = JsonConvert.SerializeObject(objImp)
                     objErrores.response = objResultado.ToString
                     envioError(objErrores)
@@ -306,7 +306,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "ImprimirWebReferencia"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -340,7 +340,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TBRecibo_KeyPress"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -406,7 +406,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMCorteCaja_Click"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -428,7 +428,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMRepimpresion_Click"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -447,7 +447,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMOpcionesAvanzadas_Click"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -486,7 +486,7 @@ Partial Public Class FPuntoVenta
             objReporteError.descripcion = ex.Message
             objReporteError.key = ApiKey
             objReporteError.metodo = "TSMActualizarInfo_Click"
-            objReporteError.tipoExcepcion = 2
+            objReporteError.tipoExcepcion = TipoErrorEnvio.Controlado
             objReporteError.request = ""
             objReporteError.response = ""
             envioError(objReporteError)
@@ -527,7 +527,7 @@ Partial Public Class FPuntoVenta
                     objErrores.descripcion = JsonArray("mensaje").ToString
                     objErrores.key = ApiKey
                     objErrores.metodo = "getMapaCoordenadas (WS)"
-                    objErrores.tipoExcepcion = 1
+                    objErrores.tipoExcepcion = TipoErrorEnvio.SP
                     objErrores.request = JsonConvert.SerializeObject(objMapa)
                     objErrores.response = JsonArray.ToString
                     envioError(objErrores)

@@ -35,7 +35,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = tryEx.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "BRestar_Click"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)
@@ -52,7 +52,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = tryEx.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "BAgregar_Click"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)
@@ -99,7 +99,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = trex.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "Agregar_Quitar"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)
@@ -173,7 +173,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = trEx.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "CalcularPrecio"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)
@@ -201,7 +201,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = trEx.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "CalcularPrecioCortesia"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)
@@ -277,7 +277,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = trEx.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "ObtenerTotal"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)
@@ -308,7 +308,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = ex.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "ObtenerTotal"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)
@@ -340,7 +340,7 @@ Partial Public Class FPuntoVenta
             nuevoError.descripcion = trEx.Message
             nuevoError.key = ModPrincipal.ApiKey
             nuevoError.metodo = "BCancelarPedido_Click"
-            nuevoError.tipoExcepcion = 2
+            nuevoError.tipoExcepcion = TipoErrorEnvio.Controlado
             nuevoError.request = ""
             nuevoError.response = ""
             ModPrincipal.envioError(nuevoError)

@@ -172,7 +172,7 @@ Partial Public Class FPuntoVenta
             ErrorTB.descripcion = ex1.Message
             ErrorTB.key = ApiKey
             ErrorTB.metodo = "BFinalizar_Click"
-            ErrorTB.tipoExcepcion = 2
+            ErrorTB.tipoExcepcion = TipoErrorEnvio.Controlado
             ErrorTB.request = Cifrar.Desencriptar_AES(json, Key)
             ' IIf evaluates both branches, so Desencriptar_AES runs on respuestaTB even when the
             ' condition is false.
@@ -198,7 +198,7 @@ Partial Public Class FPuntoVenta
             ErrorTB.descripcion = ex.Message
             ErrorTB.key = ApiKey
             ErrorTB.metodo = IIf(errorServidor = True, "BFinalizar_Click: " + metodoError, "BFinalizar_Click")
-            ErrorTB.tipoExcepcion = IIf(errorServidor = True, 1, 2)
+            ErrorTB.tipoExcepcion = IIf(errorServidor = True, TipoErrorEnvio.SP, TipoErrorEnvio.Controlado)
             ErrorTB.request = Cifrar.Desencriptar_AES(json, Key)
             ErrorTB.response = IIf(Not IsNothing(respuestaTB), Cifrar.Desencriptar_AES(respuestaTB, Key), "")
             If Not IsNothing(Respuesta) Then
@@ -384,7 +384,7 @@ Partial Public Class FPuntoVenta
             errores.descripcion = ex.Message
             errores.key = ApiKey
             errores.metodo = "EliminarControles"
-            errores.tipoExcepcion = 2
+            errores.tipoExcepcion = TipoErrorEnvio.Controlado
             errores.request = ""
             errores.response = ""
 
@@ -484,7 +484,7 @@ Partial Public Class FPuntoVenta
             errores.descripcion = ex.Message
             errores.key = ApiKey
             errores.metodo = "CrearControles"
-            errores.tipoExcepcion = 2
+            errores.tipoExcepcion = TipoErrorEnvio.Controlado
             errores.request = ""
             errores.response = ""
 
@@ -515,7 +515,7 @@ Partial Public Class FPuntoVenta
             errores.descripcion = ex.Message
             errores.key = ApiKey
             errores.metodo = "Boton_click"
-            errores.tipoExcepcion = 2
+            errores.tipoExcepcion = TipoErrorEnvio.Controlado
             errores.request = ""
             errores.response = ""
 

@@ -85,7 +85,7 @@ Partial Public Class FPuntoVenta
             ee.descripcion = ex.Message
             ee.key = ApiKey
             ee.metodo = "FPuntoVenta_Load"
-            ee.tipoExcepcion = 2
+            ee.tipoExcepcion = TipoErrorEnvio.Controlado
             ee.request = ""
             ee.response = ""
             envioError(ee)
@@ -113,7 +113,7 @@ Partial Public Class FPuntoVenta
             ee.descripcion = ex.Message
             ee.key = ApiKey
             ee.metodo = "TBReferencia_KeyPress"
-            ee.tipoExcepcion = 2
+            ee.tipoExcepcion = TipoErrorEnvio.Controlado
             ee.request = ""
             ee.response = ""
             envioError(ee)
@@ -161,7 +161,7 @@ Partial Public Class FPuntoVenta
             ee.descripcion = ex.Message
             ee.key = ApiKey
             ee.metodo = "AgregarPaquete"
-            ee.tipoExcepcion = 2
+            ee.tipoExcepcion = TipoErrorEnvio.Controlado
             ee.request = ""
             ee.response = ""
             envioError(ee)
@@ -186,7 +186,7 @@ Partial Public Class FPuntoVenta
             ee.descripcion = ex.Message
             ee.key = ApiKey
             ee.metodo = "DGVPaquete_CellClick"
-            ee.tipoExcepcion = 2
+            ee.tipoExcepcion = TipoErrorEnvio.Controlado
             ee.request = ""
             ee.response = ""
             envioError(ee)
