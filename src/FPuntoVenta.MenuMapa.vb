@@ -634,9 +634,11 @@ Partial Public Class FPuntoVenta
         If imageMapa IsNot Nothing Then
             e.Graphics.DrawImage(imageMapa, New Point(0, 0))
         End If
-        For Each zp As ZonaMapa In puntos
-            e.Graphics.DrawPolygon(New Pen(Color.Black, 0), zp.p)
-        Next
+        Using Lapiz As New Pen(Color.Black, 0)
+            For Each zp As ZonaMapa In puntos
+                e.Graphics.DrawPolygon(Lapiz, zp.p)
+            Next
+        End Using
     End Sub
 
     Private Sub PanelCanvas_MouseMove(sender As Object, e As MouseEventArgs) Handles PanelCanvas.MouseMove
