@@ -206,7 +206,7 @@ Partial Public Class FPuntoVenta
             Dim LugaresId As Integer = ObtenerFilaLugar(Lugar, "LUGAR")
             Dim Estatus As String = (From r As DataGridViewRow In DGVLugares.Rows Where CInt(r.Cells("LugaresId").Value) = LugaresId Select Status = r.Cells("LugaresStatus").Value.ToString).FirstOrDefault
             Dim EnPedido As Boolean = DGVPedido.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells("Pedido_EventoId").Value = CBEvento.SelectedValue And r.Cells("Pedido_FuncionesId").Value = CBFuncion.SelectedValue And r.Cells("Pedido_FilasId").Value = FilasId And r.Cells("Pedido_LugaresId").Value = LugaresId)
-            If EnPedido Or Estatus = "VENDIDO" Or Estatus = "OFF" Then Exit Sub
+            If EnPedido Or Estatus = "VENDIDO" Then Exit Sub
 
             Tiempo()
             LimpiarCalculadora()
