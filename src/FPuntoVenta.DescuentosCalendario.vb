@@ -117,14 +117,20 @@ Partial Public Class FPuntoVenta
         Dim TotalCargos As Double = 0
         If (DGVPedido.Rows.Count > 0) Then
             For I As Integer = 0 To (DGVPedido.Rows.Count - 1)
-                ' Exclusive, courtesy and reserved seats add no service charge. Every row needs a
-                ' Pedido_VentasBolTip value, or ToString throws.
-                If (DGVPedido.Rows(I).Cells("Pedido_VentasBolTip").Value.ToString <> "EXCLUSIVO" And DGVPedido.Rows(I).Cells("Pedido_VentasBolTip").Value.ToString <> "CORTESIA" And DGVPedido.Rows(I).Cells("Pedido_VentasBolTip").Value.ToString <> "RESERVADO") Then
+                If PagaCargo(DGVPedido.Rows(I)) Then
                     TotalCargos = TotalCargos + CDbl(DGVPedido.Rows(I).Cells("Pedido_DescuentoCargo").Value)
                 End If
             Next
         End If
         Return TotalCargos
+    End Function
+
+    ''' <summary>
+    ''' Exclusive, courtesy and reserved seats add no service charge. Every row needs a
+    ''' Pedido_VentasBolTip value, or ToString throws.
+    ''' </summary>
+    Private Function PagaCargo(Renglon As DataGridViewRow) As Boolean
+        Return Not {"EXCLUSIVO", "CORTESIA", "RESERVADO"}.Contains(Renglon.Cells("Pedido_VentasBolTip").Value.ToString)
     End Function
 
     Public Function RedondearDecimales(ByVal valor As Double, ByVal decimales As Integer) As String

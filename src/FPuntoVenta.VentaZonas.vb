@@ -317,7 +317,7 @@ Partial Public Class FPuntoVenta
         Dim Total As Double = 0
         For Each BolD In g
             Total += CDbl(BolD.Cells("Pedido_SubTotal").Value)
-            If Not {"EXCLUSIVO", "CORTESIA", "RESERVADO"}.Contains(BolD.Cells("Pedido_VentasBolTip").Value.ToString) Then
+            If PagaCargo(BolD) Then
                 Total += CDbl(BolD.Cells("Pedido_DescuentoCargo").Value)
             End If
         Next
