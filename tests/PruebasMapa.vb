@@ -1,6 +1,11 @@
 ''' <summary>Mapa de la función: contornos, cuadrícula de lugares y sus botones.</summary>
 Public Class PruebasMapa
 
+    Private Sub AbrirMapa(f As FPuntoVenta)
+        f.TCSeleccion.SelectedIndex = 1
+        Llamar(f, "TCSeleccion_Selected", f.TCSeleccion, New TabControlEventArgs(f.TPMapa, 1, TabControlAction.Selected))
+    End Sub
+
     Private Sub AbrirSubzona(f As FPuntoVenta, x As Integer, y As Integer)
         Llamar(f, "PanelCanvas_Click", f.PanelCanvas, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
@@ -13,8 +18,7 @@ Public Class PruebasMapa
     Public Sub Lugares_SeVendenUnaVezYLosReservadosSePuedenTomar()
         Dim f = Entrar()
         Elegir(f, 1, 11)
-        f.TCSeleccion.SelectedIndex = 1
-        Llamar(f, "TCSeleccion_Selected", f.TCSeleccion, New TabControlEventArgs(f.TPMapa, 1, TabControlAction.Selected))
+        AbrirMapa(f)
         Assert.Equal(3, CType(Campo(f, "puntos"), IList).Count)
 
         AbrirSubzona(f, 20, 20)
@@ -68,7 +72,7 @@ Public Class PruebasMapa
         ' Sin servidor, el mapa avisa el error en lugar de quedar en blanco.
         CLGeneral.CLGeneral.Mensajes.Clear()
         WSAutenticacion.WebService.Url = "http://localhost:1/"
-        Llamar(f, "TCSeleccion_Selected", f.TCSeleccion, New TabControlEventArgs(f.TPMapa, 1, TabControlAction.Selected))
+        AbrirMapa(f)
         Assert.StartsWith("Error: ", CLGeneral.CLGeneral.Mensajes.Single())
         Salir(f)
     End Sub
@@ -77,8 +81,7 @@ Public Class PruebasMapa
     Public Sub PedidoMixto_SiNoSeConfirmaSeLiberanLosLugaresPorCobrar()
         Dim f = Entrar()
         Elegir(f, 1, 11)
-        f.TCSeleccion.SelectedIndex = 1
-        Llamar(f, "TCSeleccion_Selected", f.TCSeleccion, New TabControlEventArgs(f.TPMapa, 1, TabControlAction.Selected))
+        AbrirMapa(f)
         AbrirSubzona(f, 300, 200)
         ClicLugar(f, 2, 0)
         ClicLugar(f, 2, 1)
